@@ -1,0 +1,65 @@
+Partial Class Full
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents ScatterGraph1 As NationalInstruments.UI.WindowsForms.ScatterGraph
+    Friend WithEvents ScatterPlot1 As NationalInstruments.UI.ScatterPlot
+    Friend WithEvents XAxis1 As NationalInstruments.UI.XAxis
+    Friend WithEvents YAxis1 As NationalInstruments.UI.YAxis
+    Friend WithEvents BackgroundWorker1 As System.ComponentModel.BackgroundWorker
+    Friend WithEvents Timer1 As System.Windows.Forms.Timer
+    Friend WithEvents Deriv As NationalInstruments.UI.ScatterPlot
+    Friend WithEvents MaxCountCursor As NationalInstruments.UI.XYCursor
+    Friend WithEvents LabelSec As System.Windows.Forms.Label
+    Friend WithEvents PictureBox1 As System.Windows.Forms.PictureBox
+    Friend WithEvents PictureBoxSoundBlue As System.Windows.Forms.PictureBox
+    Friend WithEvents Panel1 As System.Windows.Forms.Panel
+    Friend WithEvents Panel3 As System.Windows.Forms.Panel
+    Friend WithEvents PanelStart As System.Windows.Forms.Panel
+    Friend WithEvents LabelVersion As System.Windows.Forms.Label
+    Friend WithEvents LabelCopy As System.Windows.Forms.Label
+    Friend WithEvents BackgroundWorker2 As System.ComponentModel.BackgroundWorker
+    Friend WithEvents PictureBoxSoundGray As System.Windows.Forms.PictureBox
+    Friend WithEvents LabelDebug As System.Windows.Forms.Label
+    Friend WithEvents PictureBox2 As System.Windows.Forms.PictureBox
+    Friend WithEvents PanelError As System.Windows.Forms.Panel
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents Label11 As System.Windows.Forms.Label
+    Friend WithEvents PictureBox3 As System.Windows.Forms.PictureBox
+    Friend WithEvents PictureBoxGraphBlue As System.Windows.Forms.PictureBox
+    Friend WithEvents PictureBoxGraphGray As System.Windows.Forms.PictureBox
+    Friend WithEvents Panel2 As System.Windows.Forms.Panel
+    Friend WithEvents LabelInstruction As System.Windows.Forms.Label
+    Friend WithEvents Label8 As System.Windows.Forms.Label
+    Friend WithEvents LabelSacnning As System.Windows.Forms.Label
+    Friend WithEvents Tank1 As NationalInstruments.UI.WindowsForms.Tank
+    Friend WithEvents SerialPort1 As System.IO.Ports.SerialPort
+    Friend WithEvents RawData As NationalInstruments.UI.ScatterPlot
+    Friend WithEvents Slide1 As NationalInstruments.UI.WindowsForms.Slide
+    Friend WithEvents PictureBox5 As System.Windows.Forms.PictureBox
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents Switch1 As NationalInstruments.UI.WindowsForms.Switch
+    Friend WithEvents PictureBox6 As System.Windows.Forms.PictureBox
+    Friend WithEvents LabelUV As System.Windows.Forms.Label
+    Friend WithEvents PictureBox8 As System.Windows.Forms.PictureBox
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents PictureBoxSave As System.Windows.Forms.PictureBox
+    Friend WithEvents BackgroundWorker4 As System.ComponentModel.BackgroundWorker
+    Friend WithEvents PanelInst As System.Windows.Forms.Panel
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents Label10 As System.Windows.Forms.Label
+    Friend WithEvents Label13 As System.Windows.Forms.Label
+    Friend WithEvents Label12 As System.Windows.Forms.Label
+    Friend WithEvents txtInt As System.Windows.Forms.TextBox
+    Friend WithEvents CheckBox1 As System.Windows.Forms.CheckBox
+    Friend WithEvents Label14 As System.Windows.Forms.Label
+    Friend WithEvents Panel4 As System.Windows.Forms.Panel
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents LabelID As System.Windows.Forms.Label
+    Friend WithEvents PictureBox4 As System.Windows.Forms.PictureBox
+    Friend WithEvents PictureBox7 As System.Windows.Forms.PictureBox
+    Friend WithEvents PictureBoxPause As System.Windows.Forms.PictureBox
+
+End Class

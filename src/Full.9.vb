@@ -1,0 +1,274 @@
+Imports System.IO
+Imports System.Math
+Imports NationalInstruments.UI
+Imports NationalInstruments.UI.WindowsForms
+Partial Public Class Full
+    Inherits System.Windows.Forms.Form
+
+    ''' <summary>
+    ''' Fills ListView1 with a "Diamonds:" header, the diamond rows sorted by name, a blank spacer
+    ''' row, a "Colored stones:" header, then the remaining rows sorted by name. The list must be
+    ''' empty beforehand, because the header styling targets Items(0).
+    ''' </summary>
+    Public Sub PopulateListViewLibraryItems()
+
+        Dim ReferenceListLine As ListViewItem
+
+        LibraryExists = True
+
+        Reflist(0) = "Diamonds:"
+        Reflist(1) = ""
+        Reflist(2) = ""
+        ReferenceListLine = New ListViewItem(Reflist)
+        ListView1.Items.Add(ReferenceListLine)
+
+        ListView1.Items(0).SubItems(0).ForeColor = Color.White
+        ListView1.Items(0).SubItems(0).Font = New Font("Segoe UI", 13, FontStyle.Bold)
+
+        Dim DiamondsTable As DataTable = New DataTable()
+        DiamondsTable.Columns.Add("Column1")
+        DiamondsTable.Columns.Add("Column2")
+        DiamondsTable.Columns.Add("Column3")
+
+        Dim ReferenceListreader As New StreamReader(ReferenceListFullName)
+        Dim stream As String = ReferenceListreader.ReadToEnd()
+        ' vbNewLine is converted to its first character here, so the text splits on carriage
+        ' returns only. Each following piece keeps its leading line feed, which the loop strips.
+        Dim lines() As String = stream.Split(New String(vbNewLine, 1))
+        ReferenceListreader.Close()
+
+        Dim LineCount As Integer = 0
+        Dim linee As String
+        Dim data() As Object
+
+        ' Stops one short of the last piece, so text after the final line break is never read. The
+        ' file needs a trailing line break for its last entry to appear.
+        For i As Integer = 0 To UBound(lines) - 1
+            linee = lines(i)
+            linee = Replace(linee, vbLf, "")
+            linee = Replace(linee, vbCrLf, "")
+            linee = Replace(linee, vbCr, "")
+            linee = Replace(linee, vbTab, "")
+            linee = Trim(linee)
+            ' An asterisk in the file becomes a line break in the displayed text.
+            linee = Replace(linee, "*", vbNewLine)
+
+
+            ' Skips comment lines starting with # and blank lines.
+            If Not Strings.Left(linee, 1) = "#" And Len(linee) > 0 Then
+
+                ' Case-sensitive prefix test. Every entry line needs at least three ;-separated
+                ' fields, or data(2) throws.
+                If Strings.Left(linee, 7) = "Diamond" Or Strings.Left(linee, 14) = "Synth. diamond" Then
+
+                    data = Split(linee, ";")
+                    Reflist(0) = Trim(data(0))
+                    Reflist(1) = Trim(data(1))
+                    Reflist(2) = Trim(data(2))
+
+                    DiamondsTable.Rows.Add(Trim(data(0)), Trim(data(1)), Trim(data(2)))
+                    LineCount += 1
+
+
+                End If
+
+            End If
+
+        Next
+
+        Dim DiamondsTableView As DataView
+        DiamondsTableView = DiamondsTable.DefaultView
+        ' Sorts on the first field as text.
+        DiamondsTableView.Sort = "Column1 ASC"
+
+        Dim sortedDTDiamonds As DataTable
+
+        sortedDTDiamonds = DiamondsTableView.ToTable()
+
+        Dim ij As Integer
+        For ij = 0 To sortedDTDiamonds.Rows.Count - 1
+
+            Reflist(0) = sortedDTDiamonds.Rows(ij).Item(0)
+            Reflist(1) = sortedDTDiamonds.Rows(ij).Item(1)
+            Reflist(2) = sortedDTDiamonds.Rows(ij).Item(2)
+
+            ReferenceListLine = New ListViewItem(Reflist)
+            ListView1.Items.Add(ReferenceListLine)
+
+        Next
+
+
+
+        ' Spacer row between the two groups.
+        Reflist(0) = "   "
+        Reflist(1) = ""
+        Reflist(2) = ""
+        ReferenceListLine = New ListViewItem(Reflist)
+        ListView1.Items.Add(ReferenceListLine)
+
+        Reflist(0) = "Colored stones:"
+        Reflist(1) = ""
+        Reflist(2) = ""
+        ReferenceListLine = New ListViewItem(Reflist)
+        ListView1.Items.Add(ReferenceListLine)
+
+        ' The row just added is the "Colored stones:" header.
+        ListView1.Items(ListView1.Items.Count - 1).SubItems(0).ForeColor = Color.White
+        ListView1.Items(ListView1.Items.Count - 1).SubItems(0).Font = New Font("Segoe UI", 13, FontStyle.Bold)
+
+        Dim ColoredStonesTable As DataTable = New DataTable()
+        ColoredStonesTable.Columns.Add("Column1")
+        ColoredStonesTable.Columns.Add("Column2")
+        ColoredStonesTable.Columns.Add("Column3")
+
+        LineCount = 0
+
+        For i As Integer = 0 To UBound(lines) - 1
+            linee = lines(i)
+            linee = Replace(linee, vbLf, "")
+            linee = Replace(linee, vbCrLf, "")
+            linee = Replace(linee, vbCr, "")
+            linee = Replace(linee, vbTab, "")
+            linee = Trim(linee)
+            linee = Replace(linee, "*", vbNewLine)
+
+            If Not Strings.Left(linee, 1) = "#" And Len(linee) > 0 Then
+                ' Coloured stones are every remaining entry. This is the exact complement of the
+                ' diamond test, so each entry lands in exactly one group.
+                If Not Strings.Left(linee, 7) = "Diamond" Then
+                    If Not Strings.Left(linee, 14) = "Synth. diamond" Then
+
+                        data = Split(linee, ";")
+                        Reflist(0) = Trim(data(0))
+                        Reflist(1) = Trim(data(1))
+                        Reflist(2) = Trim(data(2))
+
+                        ColoredStonesTable.Rows.Add(Trim(data(0)), Trim(data(1)), Trim(data(2)))
+                        LineCount += 1
+
+                    End If
+                End If
+            End If
+
+        Next
+
+        Dim ColoredStonesTableView As DataView
+
+        ColoredStonesTableView = ColoredStonesTable.DefaultView
+        ColoredStonesTableView.Sort = "Column1 ASC"
+        Dim sortedDT As DataTable
+
+
+        sortedDT = ColoredStonesTableView.ToTable()
+
+
+        For ij = 0 To sortedDT.Rows.Count - 1
+
+            Reflist(0) = sortedDT.Rows(ij).Item(0)
+            Reflist(1) = sortedDT.Rows(ij).Item(1)
+            Reflist(2) = sortedDT.Rows(ij).Item(2)
+
+            ReferenceListLine = New ListViewItem(Reflist)
+            ListView1.Items.Add(ReferenceListLine)
+
+        Next
+
+        ' Selects the "Diamonds:" header.
+        ListView1.Items(0).Selected = True
+
+    End Sub
+
+    Private Sub Button7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button7.Click
+        ListView1.Items.Clear()
+        ' The mode is set before repopulating because OpenReferenceAsNewSpectrum takes the file
+        ' name from a different column depending on it.
+        ReferenceListMode = "SavedSpectra"
+        PopulateListViewMySpectraItems()
+    End Sub
+
+    Private Sub Button9_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button9.Click
+        ListView1.Items.Clear()
+        ReferenceListMode = "Library"
+        PopulateListViewLibraryItems()
+    End Sub
+
+    Public Sub OpenReferenceAsNewSpectrum()
+        Dim fileExists As Boolean
+        Dim path As String = ""
+
+        If ReferenceListMode = "Library" Then
+            ' Library rows keep the file name in the second field, relative to ReferenceListPath.
+            ' Header and spacer rows have an empty second field, which gives a folder path that
+            ' FileExists rejects, so double-clicking them plots nothing. Throws if no row is
+            ' selected.
+            path = ReferenceListPath & "\" & ListView1.SelectedItems(0).SubItems(1).Text
+        End If
+
+        If ReferenceListMode = "SavedSpectra" Then
+            path = SavePath & "\" & ListView1.SelectedItems(0).SubItems(0).Text
+        End If
+
+        fileExists = My.Computer.FileSystem.FileExists(path)
+
+        If fileExists Then
+            Dim sr As New StreamReader(path)
+            Dim stream As String = sr.ReadToEnd()
+            Dim lines() As String = stream.Split(New String(vbNewLine, 1))
+            sr.Close()
+
+            Dim Xml() As Double
+            Dim Yml() As Double
+
+            Dim dataArray() As Object
+            Dim LineCount As Integer = 0
+            Dim linee As String
+
+            For i As Integer = 0 To UBound(lines) - 1
+                linee = lines(i)
+                linee = Replace(linee, vbLf, "")
+                linee = Replace(linee, vbCrLf, "")
+                linee = Replace(linee, vbCr, "")
+                linee = Trim(linee)
+
+                ' Matches only a line that is exactly #EOF after trimming, because Left returns
+                ' the whole string when it is shorter. Lines after it are ignored.
+                If Strings.Left(linee, 11) = "#EOF" Then Exit For
+
+                ' Every other line, blank ones included, is read as an X,Y point.
+                If Not Strings.Left(linee, 1) = "#" Then
+                    ReDim Preserve Xml(LineCount)
+                    ReDim Preserve Yml(LineCount)
+
+                    ' A comma takes priority over a tab as the separator.
+                    If InStr(linee, ",") Then
+                        dataArray = Split(linee, ",")
+                    ElseIf InStr(linee, vbTab) Then
+                        dataArray = Split(linee, vbTab)
+                    End If
+
+                    ' Val reads the leading number with a dot decimal and gives 0 for non-numeric
+                    ' text.
+                    Xml(LineCount) = Val(Trim(dataArray(0)))
+                    Yml(LineCount) = Val(Trim(dataArray(1)))
+
+                    LineCount += 1
+                Else
+                End If
+            Next
+
+            ' Plot 3 is emptied and hidden, and the spectrum replaces whatever plot 0 showed.
+            ScatterGraph1.Plots(3).ClearData()
+            ScatterGraph1.Plots(3).Visible = False
+
+            ScatterGraph1.Plots(0).ClearData()
+            ScatterGraph1.Plots(0).PlotXY(Xml, Yml)
+
+        End If
+
+    End Sub
+
+    Private Sub ListView1_DoubleClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ListView1.DoubleClick
+        OpenReferenceAsNewSpectrum()
+    End Sub
+
+End Class
