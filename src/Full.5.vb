@@ -7,11 +7,6 @@ Imports System.Threading
 Partial Public Class Full
     Inherits System.Windows.Forms.Form
 
-    Const WM_APPCOMMAND As UInt32 = &H319
-    <DllImport("user32.dll", EntryPoint:="SendMessage", CharSet:=CharSet.Auto, SetLastError:=True)> _
-    Private Shared Function SendMessage(ByVal hWnd As IntPtr, ByVal Msg As UInt32, ByVal wParam As IntPtr, ByVal lParam As IntPtr) As IntPtr
-    End Function
-
     Friend WithEvents PanelOBROVEL As Panel
     Friend WithEvents PanelOBROVEL2 As Panel
 
