@@ -40,6 +40,14 @@ Partial Public Class Full
                     SpectrometerConnected = True
                 End If
             Next
+            ' None has the required serial: the user picks one, and its OK runs
+            ' InitializeSpectrometer, which sets the module's SerialNumber.
+            If SpectrometerConnected = False Then
+                Module1.SerialNumber = ""
+                SelectSpectrometer.PopulateSpectrometers()
+                SelectSpectrometer.ShowDialog()
+                SpectrometerConnected = (Module1.SerialNumber <> "")
+            End If
         End If
         ' A single device is used without checking its serial number.
         If SpectrometerCount = 1 Then

@@ -71,8 +71,8 @@ Partial Public Class Full
                 PictureBox4.Visible = False
                 Label1.Visible = False
                 Label10.Visible = False
-                PanelOBROVEL.Visible = True
-                PanelOBROVEL2.Visible = True
+                PanelHRD.Visible = True
+                PanelHRD2.Visible = True
                 Me.Refresh()
             Else
                 ProdName = "EXA"

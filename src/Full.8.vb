@@ -248,7 +248,7 @@ Partial Public Class Full
 
     End Sub
 
-    Private Sub Button3_Click(sender As Object, e As EventArgs) Handles Button3.Click
+    Private Sub Button3_Click(sender As Object, e As EventArgs) Handles Button3.Click, PictureBoxGraphGray.Click, PictureBoxPause.Click
 
         PanelInst.Visible = False
         Tank1.Visible = False
@@ -275,6 +275,7 @@ Partial Public Class Full
         PictureBoxPause.Visible = False
         PictureBoxPlay.Visible = True
         LabelSacnning.Visible = False
+        WasteMode = True
 
         ' When a library exists, the graph is narrowed to make room for the reference panels. Play
         ' reverses this by the same amount.
@@ -349,7 +350,7 @@ Partial Public Class Full
         End Try
     End Sub
 
-    Private Sub Button6_Click(sender As Object, e As EventArgs) Handles Button6.Click
+    Private Sub Button6_Click(sender As Object, e As EventArgs) Handles Button6.Click, Label7.Click
         ' Label5's text acts as the state of the two-step start. The first click takes the dark
         ' reference while the cap is still on. The next click starts acquisition.
         If Label5.Text = "Initializing" Then
@@ -404,6 +405,92 @@ Partial Public Class Full
 
     Private Sub PictureBox11_Click(sender As Object, e As EventArgs) Handles PictureBox11.Click
 
+    End Sub
+
+    Private Sub PictureBox5_Click(sender As Object, e As EventArgs) Handles PictureBox5.Click
+
+    End Sub
+
+    Private Sub PanelStart_Paint(sender As Object, e As PaintEventArgs) Handles PanelStart.Paint
+    End Sub
+
+    Private Sub BackgroundWorker2_DoWork(sender As Object, e As DoWorkEventArgs) Handles BackgroundWorker2.DoWork
+        ' The worker stays busy while the sound plays, so a pass during it does not restart it.
+        TPass.PlaySync()
+    End Sub
+
+    Private Sub BackgroundWorker4_DoWork(sender As Object, e As DoWorkEventArgs) Handles BackgroundWorker4.DoWork
+        TRefer.PlaySync()
+    End Sub
+
+    Private Sub PictureBoxSoundBlue_Click(sender As Object, e As EventArgs) Handles PictureBoxSoundBlue.Click
+        Sound = False
+        PictureBoxSoundBlue.Visible = False
+        PictureBoxSoundGray.Visible = True
+        ' Playing the silent sound cuts a pass or refer sound that is still playing.
+        TSilent.Play()
+    End Sub
+
+    Private Sub PictureBoxSoundGray_Click(sender As Object, e As EventArgs) Handles PictureBoxSoundGray.Click
+        Sound = True
+        PictureBoxSoundGray.Visible = False
+        PictureBoxSoundBlue.Visible = True
+    End Sub
+
+    Private Sub PictureBoxGraphBlue_Click(sender As Object, e As EventArgs) Handles PictureBoxGraphBlue.Click
+        ' A paused graph resumes first, which also undoes the graph shift of the pause.
+        If WasteMode = True Then PictureBoxPlay_Click(sender, e)
+        Graph = False
+        ScatterGraph1.Visible = False
+        PictureBoxGraphBlue.Visible = False
+        PictureBoxGraphGray.Visible = True
+        PictureBoxPause.Visible = False
+        PictureBoxPlay.Visible = False
+        PictureBox6.Visible = False
+        PictureBoxSave.Visible = False
+        Tank1.Visible = True
+        LabelSacnning.Visible = True
+        LabelInstruction.Text = "Point the probe tip on colorless to near colorless (colors D-N) diamond. " & ProdName & " reports 'PASS' when it detects a natural diamond." & vbCrLf & "Note! Do not use this operating mode for testing fancy colored diamonds or colored gems."
+    End Sub
+
+    Private Sub PictureBoxSave_Click(sender As Object, e As EventArgs) Handles PictureBoxSave.Click
+        FormSave.ShowDialog()
+    End Sub
+
+    Private Sub PictureBox6_Click(sender As Object, e As EventArgs) Handles PictureBox6.Click
+        Setting.ShowDialog()
+    End Sub
+
+    ''' <summary>
+    ''' The window has no border, so the header icon and the error panel's OK are its exit.
+    ''' </summary>
+    Private Sub PictureBox2_Click(sender As Object, e As EventArgs) Handles PictureBox2.Click, Label11.Click
+        BackgroundWorker1.CancelAsync()
+        wrapper.closeAllSpectrometers()
+        Me.Close()
+    End Sub
+
+    ''' <summary>
+    ''' A click on the brand, then a double-click on the instruction line, toggles the technician
+    ''' controls: the hidden "expr" button and the drift slide.
+    ''' </summary>
+    Private Sub Label8_Click(sender As Object, e As EventArgs) Handles Label8.Click, Label8.DoubleClick, Label1.Click, PictureBox4.Click
+        FirstAdminSequenceDetected = True
+    End Sub
+
+    Private Sub LabelInstruction_DoubleClick(sender As Object, e As EventArgs) Handles LabelInstruction.DoubleClick
+        If FirstAdminSequenceDetected = True Then
+            AdminMode = Not AdminMode
+            Button3.Visible = AdminMode
+            Slide1.Visible = AdminMode
+            FirstAdminSequenceDetected = False
+        End If
+    End Sub
+
+    Private Sub Slide1_AfterChangeValue(sender As Object, e As AfterChangeNumericValueEventArgs) Handles Slide1.AfterChangeValue
+        Drift = Slide1.Value
+        ' FullMiddle then re-reads the wavelengths shifted by the new drift.
+        DriftChanged = True
     End Sub
 
     Public Sub PopulateListViewMySpectraItems()

@@ -12,25 +12,61 @@ Module Harness
     ReadOnly ExeFolder As String = OBLEMEX.App_Path()
     ReadOnly DeviceFolder As String = Path.Combine(ExeFolder, "Spectrometers")
 
-    ''' <summary>Runs body on a fresh STA thread with a Windows Forms message context.</summary>
-    Sub OnUiThread(ByVal body As Action)
-        Dim failure As ExceptionDispatchInfo = Nothing
+    ReadOnly Work As New Concurrent.BlockingCollection(Of Action)
+    ReadOnly UiThread As Thread = StartUiThread()
+
+    ''' <summary>One STA thread with a Windows Forms message context runs every test body, as the
+    ''' program's one UI thread (Mono posts every BackgroundWorker completion to one thread).</summary>
+    Function StartUiThread() As Thread
         Dim ui As New Thread(Sub()
                                  SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext())
-                                 Try
-                                     body()
-                                 Catch ex As Exception
-                                     failure = ExceptionDispatchInfo.Capture(ex)
-                                 Finally
-                                     For Each form As Form In Application.OpenForms.Cast(Of Form).ToList()
-                                         form.Dispose()
-                                     Next
-                                 End Try
+                                 For Each item As Action In Work.GetConsumingEnumerable()
+                                     item()
+                                 Next
                              End Sub)
+        ui.IsBackground = True
         ui.SetApartmentState(ApartmentState.STA)
         ui.Start()
-        ui.Join()
+        Return ui
+    End Function
+
+    ''' <summary>Runs body on the UI thread; afterwards stops the scan loop and disposes the default
+    ''' forms, so the next test starts with new ones.</summary>
+    Sub OnUiThread(ByVal body As Action)
+        Dim failure As ExceptionDispatchInfo = Nothing
+        Using done As New ManualResetEventSlim()
+            Work.Add(Sub()
+                         Dim handlerFailure As ThreadExceptionEventHandler = Sub(s, e) failure = If(failure, ExceptionDispatchInfo.Capture(e.Exception))
+                         AddHandler Application.ThreadException, handlerFailure
+                         Try
+                             body()
+                         Catch ex As Exception
+                             failure = If(failure, ExceptionDispatchInfo.Capture(ex))
+                         Finally
+                             For Each main As OBLEMEX.Full In Application.OpenForms.OfType(Of OBLEMEX.Full).ToList()
+                                 StopScanning(main)
+                             Next
+                             RemoveHandler Application.ThreadException, handlerFailure
+                             With OBLEMEX.My.MyProject.Forms
+                                 .Full = Nothing
+                                 .Setting = Nothing
+                                 .FormSave = Nothing
+                                 .SelectSpectrometer = Nothing
+                             End With
+                             done.Set()
+                         End Try
+                     End Sub)
+            done.Wait()
+        End Using
         If failure IsNot Nothing Then failure.Throw()
+    End Sub
+
+    ''' <summary>Ends a running scan loop the way the program does: cancel, and the loop stops
+    ''' after the scan in progress.</summary>
+    Sub StopScanning(ByVal main As OBLEMEX.Full)
+        main.BackgroundWorker1.CancelAsync()
+        WaitFor(Function() Not main.BackgroundWorker1.IsBusy)
+        WaitFor(Function() False, 0.2)
     End Sub
 
     ''' <summary>Lays out the exe's folder: the shipped Settings.ini with the given "key=value"
@@ -43,13 +79,21 @@ Module Harness
             ini.WriteString("Settings", setting.Split("="c)(0), setting.Split("="c)(1))
         Next
         If Directory.Exists(DeviceFolder) Then Directory.Delete(DeviceFolder, True)
+        For Each calibration As String In Directory.GetFiles(ExeFolder, "EXACALIB_*.txt")
+            File.Delete(calibration)
+        Next
         If devices Is Nothing Then Exit Sub
         Directory.CreateDirectory(DeviceFolder)
         For Each device In devices
-            File.WriteAllLines(Path.Combine(DeviceFolder, device.Key & ".txt"),
-                Enumerable.Range(0, 1024).Select(Function(i) 340 + i * 510 / 1023).
-                Select(Function(wl) FormattableString.Invariant($"{wl},{device.Value(wl)}")))
+            WriteDevice(device.Key, device.Value)
         Next
+    End Sub
+
+    ''' <summary>Writes (or swaps) what a device's probe sees: counts(wavelength) at 100 ms.</summary>
+    Sub WriteDevice(ByVal name As String, ByVal counts As Func(Of Double, Double))
+        File.WriteAllLines(Path.Combine(DeviceFolder, name & ".txt"),
+            Enumerable.Range(0, 1024).Select(Function(i) 340 + i * 510 / 1023).
+            Select(Function(wl) FormattableString.Invariant($"{wl},{counts(wl)}")))
     End Sub
 
     Function OneDevice(ByVal counts As Func(Of Double, Double)) As Dictionary(Of String, Func(Of Double, Double))
@@ -80,6 +124,28 @@ Module Harness
         End While
         Return condition()
     End Function
+
+    ''' <summary>Raises a control's Click (or DoubleClick) as a user's click does.</summary>
+    Sub Click(ByVal control As Control, Optional ByVal eventName As String = "OnClick")
+        GetType(Control).GetMethod(eventName, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(control, {EventArgs.Empty})
+    End Sub
+
+    ''' <summary>Answers, as a person would, each of the next dialogs as it shows (a dialog is
+    ''' modal, so the test cannot act on it from the line that opens it).</summary>
+    Sub AnswerDialogs(ParamArray answers() As Action(Of Form))
+        Dim pending As New Queue(Of Action(Of Form))(answers)
+        Dim known As New HashSet(Of Form)(Application.OpenForms.Cast(Of Form))
+        Dim poll As New System.Windows.Forms.Timer With {.Interval = 100}
+        AddHandler poll.Tick, Sub()
+                                  Dim dialog As Form = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.Modal AndAlso f.Visible AndAlso Not known.Contains(f))
+                                  If dialog Is Nothing Then Exit Sub
+                                  known.Add(dialog)
+                                  Dim answer As Action(Of Form) = pending.Dequeue()
+                                  If pending.Count = 0 Then poll.Dispose()
+                                  answer(dialog)
+                              End Sub
+        poll.Start()
+    End Sub
 
     ''' <summary>Shows the default main window, as the start does, and waits for Timer1's connection.</summary>
     Function StartProgram() As OBLEMEX.Full
