@@ -43,10 +43,13 @@ Module Harness
                          Catch ex As Exception
                              failure = If(failure, ExceptionDispatchInfo.Capture(ex))
                          Finally
+                             ' The scan that fails when the loop is stopped has no result for the loop to read.
+                             RemoveHandler Application.ThreadException, handlerFailure
+                             AddHandler Application.ThreadException, AddressOf IgnoreException
                              For Each main As OBLEMEX.Full In Application.OpenForms.OfType(Of OBLEMEX.Full).ToList()
                                  StopScanning(main)
                              Next
-                             RemoveHandler Application.ThreadException, handlerFailure
+                             RemoveHandler Application.ThreadException, AddressOf IgnoreException
                              With OBLEMEX.My.MyProject.Forms
                                  .Full = Nothing
                                  .Setting = Nothing
@@ -61,12 +64,15 @@ Module Harness
         If failure IsNot Nothing Then failure.Throw()
     End Sub
 
-    ''' <summary>Ends a running scan loop the way the program does: cancel, and the loop stops
-    ''' after the scan in progress.</summary>
+    ''' <summary>Ends a running scan loop as the program's exit does, by closing the devices: the
+    ''' next scan fails and queues no other (a cancel alone is cleared before the loop reads it).</summary>
     Sub StopScanning(ByVal main As OBLEMEX.Full)
-        main.BackgroundWorker1.CancelAsync()
+        OBLEMEX.wrapper.closeAllSpectrometers()
         WaitFor(Function() Not main.BackgroundWorker1.IsBusy)
         WaitFor(Function() False, 0.2)
+    End Sub
+
+    Sub IgnoreException(ByVal sender As Object, ByVal e As ThreadExceptionEventArgs)
     End Sub
 
     ''' <summary>Lays out the exe's folder: the shipped Settings.ini with the given "key=value"
@@ -131,7 +137,8 @@ Module Harness
     End Sub
 
     ''' <summary>Answers, as a person would, each of the next dialogs as it shows (a dialog is
-    ''' modal, so the test cannot act on it from the line that opens it).</summary>
+    ''' modal, so the test cannot act on it from the line that opens it). The answer is posted, so
+    ''' a dialog it opens in turn is answered from that dialog's own message loop.</summary>
     Sub AnswerDialogs(ParamArray answers() As Action(Of Form))
         Dim pending As New Queue(Of Action(Of Form))(answers)
         Dim known As New HashSet(Of Form)(Application.OpenForms.Cast(Of Form))
@@ -142,7 +149,7 @@ Module Harness
                                   known.Add(dialog)
                                   Dim answer As Action(Of Form) = pending.Dequeue()
                                   If pending.Count = 0 Then poll.Dispose()
-                                  answer(dialog)
+                                  dialog.BeginInvoke(answer, dialog)
                               End Sub
         poll.Start()
     End Sub
