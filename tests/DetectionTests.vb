@@ -13,8 +13,7 @@ Public Class DetectionTests
     End Sub
 
     Private Shared Function NewMain() As Full
-        Prepare(OneDevice(AddressOf Diamond), "RequiredIDCount=5", "RequiredNoIDCount=5", "ProximitySensingLimit=10000")
-        Return StartProgram()
+        Return StartWithDiamond("RequiredIDCount=5", "RequiredNoIDCount=5", "ProximitySensingLimit=10000")
     End Function
 
     <Fact>

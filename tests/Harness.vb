@@ -161,4 +161,10 @@ Module Harness
         Assert.True(WaitFor(Function() main.PanelInst.Visible OrElse main.PanelError.Visible))
         Return main
     End Function
+
+    ''' <summary>Starts the program with the natural-diamond device and the given settings.</summary>
+    Function StartWithDiamond(ParamArray settings() As String) As OBLEMEX.Full
+        Prepare(OneDevice(AddressOf Diamond), settings)
+        Return StartProgram()
+    End Function
 End Module

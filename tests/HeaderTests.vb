@@ -5,8 +5,7 @@ Public Class HeaderTests
     <Fact>
     Public Sub SoundIconsToggleSound()
         OnUiThread(Sub()
-                       Prepare(OneDevice(AddressOf Diamond))
-                       Dim main As Full = StartProgram()
+                       Dim main As Full = StartWithDiamond()
                        Click(main.PictureBoxSoundBlue)
                        Assert.False(Sound)
                        Assert.True(main.PictureBoxSoundGray.Visible)
@@ -19,8 +18,7 @@ Public Class HeaderTests
     <Fact>
     Public Sub PassAndReferPlayTheirSounds()
         OnUiThread(Sub()
-                       Prepare(OneDevice(AddressOf Diamond), "RequiredIDCount=1", "RequiredNoIDCount=1", "ProximitySensingLimit=10000")
-                       Dim main As Full = StartProgram()
+                       Dim main As Full = StartWithDiamond("RequiredIDCount=1", "RequiredNoIDCount=1", "ProximitySensingLimit=10000")
                        Dim passPlayed, referPlayed As Boolean
                        AddHandler main.BackgroundWorker2.RunWorkerCompleted, Sub(s, e) passPlayed = e.Error Is Nothing
                        AddHandler main.BackgroundWorker4.RunWorkerCompleted, Sub(s, e) referPlayed = e.Error Is Nothing
@@ -38,8 +36,7 @@ Public Class HeaderTests
     <Fact>
     Public Sub GraphModePausesPlaysAndReturnsToDetection()
         OnUiThread(Sub()
-                       Prepare(OneDevice(AddressOf Diamond))
-                       Dim main As Full = StartProgram()
+                       Dim main As Full = StartWithDiamond()
                        Click(main.PictureBoxGraphGray)
                        Assert.True(WasteMode)
                        Assert.True(main.ScatterGraph1.Visible)
@@ -61,8 +58,7 @@ Public Class HeaderTests
     <Fact>
     Public Sub VersionElevenShowsTheJScreenHeader()
         OnUiThread(Sub()
-                       Prepare(OneDevice(AddressOf Diamond), "Ver=11")
-                       Dim main As Full = StartProgram()
+                       Dim main As Full = StartWithDiamond("Ver=11")
                        Assert.Equal("J-Screen", ProdName)
                        Assert.True(main.PanelHRD.Visible)
                        Assert.False(main.Label8.Visible)
@@ -72,8 +68,7 @@ Public Class HeaderTests
     <Fact>
     Public Sub TechnicianSequenceShowsExprAndDriftSlide()
         OnUiThread(Sub()
-                       Prepare(OneDevice(AddressOf Diamond))
-                       Dim main As Full = StartProgram()
+                       Dim main As Full = StartWithDiamond()
                        Click(main.LabelInstruction, "OnDoubleClick")
                        Assert.False(main.Button3.Visible)
                        Click(main.Label8)
@@ -89,8 +84,7 @@ Public Class HeaderTests
     <Fact>
     Public Sub ExitIconClosesTheWindow()
         OnUiThread(Sub()
-                       Prepare(OneDevice(AddressOf Diamond))
-                       Dim main As Full = StartProgram()
+                       Dim main As Full = StartWithDiamond()
                        Click(main.PictureBox2)
                        Assert.True(main.IsDisposed)
                    End Sub)

@@ -12,8 +12,7 @@ Public Class LibraryTests
             "Synth. diamond HPHT;hpht.txt;Grown", "Emerald;emerald.txt;Green", ""))
         File.WriteAllText(Path.Combine(LibraryFolder, "natural.txt"), "# reference" & vbCrLf & String.Join(vbCrLf,
             Enumerable.Range(400, 401).Select(Function(wl) FormattableString.Invariant($"{wl},{Peak(wl, 420, 1.5, 3)}"))) & vbCrLf & "#EOF" & vbCrLf)
-        Prepare(OneDevice(AddressOf Diamond), "LibPath=" & LibraryFolder)
-        Return StartProgram()
+        Return StartWithDiamond("LibPath=" & LibraryFolder)
     End Function
 
     Private Shared Function Rows(ByVal main As Full) As String()

@@ -17,8 +17,7 @@ Public Class SaveAndSettingTests
     <Fact>
     Public Sub SpectrumIsSavedWithItsHeader()
         OnUiThread(Sub()
-                       Prepare(OneDevice(AddressOf Diamond))
-                       Dim main As Full = StartProgram()
+                       Dim main As Full = StartWithDiamond()
                        main.ScatterGraph1.Plots(0).PlotXY({410.0, 411.0}, {5.0, 6.5})
                        Dim lines As String() = File.ReadAllLines(Save(main, Function(f) f.Button1, "*.txt"))
                        Assert.Contains("# SerialNumber=S0670001", lines)
@@ -30,9 +29,9 @@ Public Class SaveAndSettingTests
     <Fact>
     Public Sub GraphIsSavedAsAPictureOnWhite()
         OnUiThread(Sub()
-                       Prepare(OneDevice(AddressOf Diamond))
-                       Dim main As Full = StartProgram()
+                       Dim main As Full = StartWithDiamond()
                        Using picture As New Bitmap(Save(main, Function(f) f.Button2, "*.png"))
+                           Assert.Equal(Imaging.ImageFormat.Png, picture.RawFormat)
                            Assert.Equal(main.ScatterGraph1.Size, picture.Size)
                            Assert.Equal(Color.White.ToArgb(), picture.GetPixel(1, 1).ToArgb())
                        End Using
@@ -43,8 +42,7 @@ Public Class SaveAndSettingTests
     <Fact>
     Public Sub SettingsOkAppliesRangeTimeAndSavePath()
         OnUiThread(Sub()
-                       Prepare(OneDevice(AddressOf Diamond), "SaveAllowed=0")
-                       Dim main As Full = StartProgram()
+                       Dim main As Full = StartWithDiamond("SaveAllowed=0")
                        AnswerDialogs(Sub(dialog)
                                          Dim settings As Setting = dialog
                                          settings.RadioButtonRange2.Checked = True

@@ -27,8 +27,7 @@ Public Class ScanTests
     <Fact>
     Public Sub NaturalDiamondIsReportedPass()
         OnUiThread(Sub()
-                       Prepare(OneDevice(AddressOf Diamond))
-                       Dim main As Full = StartProgram()
+                       Dim main As Full = StartWithDiamond()
                        main.Button6.PerformClick()
                        main.Button6.PerformClick()
                        Assert.True(WaitFor(Function() main.LabelSacnning.Text.Trim() = "Pass", 30))

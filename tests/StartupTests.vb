@@ -4,8 +4,7 @@ Public Class StartupTests
     <Fact>
     Public Sub StartAppliesSettingsAndConnectsTheDevice()
         OnUiThread(Sub()
-                       Prepare(OneDevice(AddressOf Diamond), "IntegrationTime=80", "TrimMin=420")
-                       Dim main As Full = StartProgram()
+                       Dim main As Full = StartWithDiamond("IntegrationTime=80", "TrimMin=420")
                        Assert.Equal("EXA", ProdName)
                        Assert.Equal(80, IntegrationTime)
                        Assert.Equal(420, TrimMin)
