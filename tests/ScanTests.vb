@@ -12,7 +12,8 @@ Public Class ScanTests
                        Assert.Equal(1280.0, CDbl(Dark1280(500)), 3)
                        Assert.Equal(5.0, CDbl(Dark5(500)), 3)
                        WriteDevice("S0670001_STS", AddressOf Diamond)
-                       main.Button6.PerformClick()
+                       ' The instruction panel's second OK is its label as much as its button.
+                       Click(main.Label7)
                        Dim plot As NationalInstruments.UI.ScatterPlot = main.ScatterGraph1.Plots(0)
                        Assert.True(WaitFor(Function() plot.GetXData().Length > 0))
                        Dim x As Double() = plot.GetXData()
