@@ -4,9 +4,9 @@ Imports System.Threading
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 ''' <summary>
-''' Runs the program as it runs for a user: each test gets its own UI thread (and so its own
-''' default forms), the shipped Settings.ini and the given device files beside the exe, and the
-''' program's globals as they are at start.
+''' Runs the program as it runs for a user: each test gets new default forms on the one UI thread,
+''' the shipped Settings.ini and the given device files beside the exe, and the program's globals
+''' as they are at start.
 ''' </summary>
 Module Harness
     ReadOnly ExeFolder As String = OBLEMEX.App_Path()
