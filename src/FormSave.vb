@@ -36,6 +36,7 @@ Public Class FormSave
                 ' The file always gets a .txt extension in the chosen folder, whatever extension
                 ' was picked. For example, choosing "a.rruff" writes "a.txt".
                 myWriter = New System.IO.StreamWriter(FolderFilesPath + "\" + FolderName + ".txt")
+                myWriter.NewLine = vbCrLf
                 myWriter.WriteLine("########################################################")
                 myWriter.WriteLine("# Contoso - Contoso Gem Devices")
                 myWriter.WriteLine("# GemmoRaman Spectrum File RAW")

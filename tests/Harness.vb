@@ -79,6 +79,8 @@ Module Harness
     ''' changes, and one device file per name ("serial_model") with counts(wavelength) at 100 ms.</summary>
     Sub Prepare(ByVal devices As Dictionary(Of String, Func(Of Double, Double)), ParamArray settings() As String)
         GetType(OBLEMEX.Module1).TypeInitializer.Invoke(Nothing, Nothing)
+        ' The program starts in its own folder, where the shipped relative paths point.
+        Directory.SetCurrentDirectory(ExeFolder)
         File.Copy(Path.Combine(ExeFolder, "Shipped", "Settings.ini"), Path.Combine(ExeFolder, "Settings.ini"), True)
         Dim ini As New OBLEMEX.IniFile(Path.Combine(ExeFolder, "Settings.ini"))
         For Each setting As String In settings
@@ -138,8 +140,9 @@ Module Harness
 
     ''' <summary>Answers, as a person would, each of the next dialogs as it shows (a dialog is
     ''' modal, so the test cannot act on it from the line that opens it). The answer is posted, so
-    ''' a dialog it opens in turn is answered from that dialog's own message loop.</summary>
-    Sub AnswerDialogs(ParamArray answers() As Action(Of Form))
+    ''' a dialog it opens in turn is answered from that dialog's own message loop. Disposing the
+    ''' returned timer drops the answers that no dialog took.</summary>
+    Function AnswerDialogs(ParamArray answers() As Action(Of Form)) As IDisposable
         Dim pending As New Queue(Of Action(Of Form))(answers)
         Dim known As New HashSet(Of Form)(Application.OpenForms.Cast(Of Form))
         Dim poll As New System.Windows.Forms.Timer With {.Interval = 100}
@@ -152,7 +155,8 @@ Module Harness
                                   dialog.BeginInvoke(answer, dialog)
                               End Sub
         poll.Start()
-    End Sub
+        Return poll
+    End Function
 
     ''' <summary>Shows the default main window, as the start does, and waits for Timer1's connection.</summary>
     Function StartProgram() As OBLEMEX.Full

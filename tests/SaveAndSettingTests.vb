@@ -1,41 +1,58 @@
 Imports OBLEMEX
 
 Public Class SaveAndSettingTests
-    Private Shared ReadOnly SaveFolder As String = Path.Combine(App_Path(), "TestSaved")
+    ''' <summary>The save folder that the build makes beside the exe, named by the shipped SavePath.</summary>
+    Private Shared ReadOnly SaveFolder As String = Path.Combine(App_Path(), "MySpectra")
 
     ''' <summary>Saves through the save icon, FormSave's button and the file dialog's own OK.</summary>
     Private Shared Function Save(ByVal main As Full, ByVal button As Func(Of FormSave, Button), ByVal pattern As String) As String
-        If Directory.Exists(SaveFolder) Then Directory.Delete(SaveFolder, True)
-        Directory.CreateDirectory(SaveFolder)
-        SavePath = SaveFolder
-        AnswerDialogs(Sub(dialog) button(CType(dialog, FormSave)).PerformClick(),
-                      Sub(fileDialog) CType(fileDialog.AcceptButton, Button).PerformClick())
-        Click(main.PictureBoxSave)
+        For Each earlier As String In Directory.GetFiles(SaveFolder)
+            File.Delete(earlier)
+        Next
+        ' A third dialog is the save's error message: closed, so that the test fails and goes on.
+        Using AnswerDialogs(Sub(dialog) button(CType(dialog, FormSave)).PerformClick(),
+                            Sub(fileDialog) CType(fileDialog.AcceptButton, Button).PerformClick(),
+                            Sub(message) message.Close())
+            Click(main.PictureBoxSave)
+        End Using
         Return Directory.GetFiles(SaveFolder, pattern).Single()
     End Function
 
     <Fact>
-    Public Sub SpectrumIsSavedWithItsHeader()
+    Public Sub SpectrumIsSavedWithItsHeaderAndReadBackFromMySpectra()
         OnUiThread(Sub()
                        Dim main As Full = StartWithDiamond()
-                       main.ScatterGraph1.Plots(0).PlotXY({410.0, 411.0}, {5.0, 6.5})
-                       Dim lines As String() = File.ReadAllLines(Save(main, Function(f) f.Button1, "*.txt"))
+                       Click(main.PictureBoxGraphGray)
+                       Dim x As Double() = {410.0, 411.0, 412.0, 413.0}
+                       main.ScatterGraph1.Plots(0).PlotXY(x, {5.0, 6.5, 8.0, 7.0})
+                       Dim saved As String = Save(main, Function(f) f.Button1, "*.txt")
+                       Dim lines As String() = File.ReadAllLines(saved)
                        Assert.Contains("# SerialNumber=S0670001", lines)
                        Assert.Contains(lines, Function(line) line.StartsWith("# ExposureTime="))
-                       Assert.Equal({"410,5", "411,6.5", "#EOF"}, lines.Skip(lines.Length - 3))
+                       Assert.Equal({"412,8", "413,7", "#EOF"}, lines.Skip(lines.Length - 3))
+                       ' The program reads its own file back: selected, it is overlaid; double-clicked, it opens.
+                       main.Button7.PerformClick()
+                       main.ListView1.Items.Cast(Of ListViewItem).Single(Function(row) row.Text = Path.GetFileName(saved)).Selected = True
+                       Assert.NotEmpty(main.ScatterGraph1.Plots(3).GetXData())
+                       Click(main.ListView1, "OnDoubleClick")
+                       Assert.Equal(x, main.ScatterGraph1.Plots(0).GetXData())
                    End Sub)
     End Sub
 
     <Fact>
-    Public Sub GraphIsSavedAsAPictureOnWhite()
+    Public Sub GraphIsSavedAsAPictureOnWhiteAndOnBlack()
         OnUiThread(Sub()
                        Dim main As Full = StartWithDiamond()
-                       Using picture As New Bitmap(Save(main, Function(f) f.Button2, "*.png"))
-                           Assert.Equal(Imaging.ImageFormat.Png, picture.RawFormat)
-                           Assert.Equal(main.ScatterGraph1.Size, picture.Size)
-                           Assert.Equal(Color.White.ToArgb(), picture.GetPixel(1, 1).ToArgb())
-                       End Using
-                       Assert.Equal(Color.Black, main.ScatterGraph1.BackColor)
+                       Dim savedOn = Sub(button As Func(Of FormSave, Button), back As Color)
+                                         Using picture As New Bitmap(Save(main, button, "*.png"))
+                                             Assert.Equal(Imaging.ImageFormat.Png, picture.RawFormat)
+                                             Assert.Equal(main.ScatterGraph1.Size, picture.Size)
+                                             Assert.Equal(back.ToArgb(), picture.GetPixel(1, 1).ToArgb())
+                                         End Using
+                                         Assert.Equal(Color.Black, main.ScatterGraph1.BackColor)
+                                     End Sub
+                       savedOn(Function(f) f.Button2, Color.White)
+                       savedOn(Function(f) f.Button3, Color.Black)
                    End Sub)
     End Sub
 
