@@ -97,7 +97,7 @@ Public Class Setting
             ' appears.
             Thread.Sleep(1200)
             MsgBox("The software will be shut down. Please tap OK-button and restart the software by tapping its software icon on desktop.", , "Notice")
-            Full.Close()
+            Full.BeginInvoke(New MethodInvoker(AddressOf Full.Close))
         End If
 
         Me.Close()

@@ -78,4 +78,21 @@ Public Class SaveAndSettingTests
                        Assert.Equal(1, ini.GetInteger("Settings", "SaveAllowed", 0))
                    End Sub)
     End Sub
+
+    <Fact>
+    Public Sub SettingsOkWithTheAdvancedPartWritesDriftAndShutsDown()
+        OnUiThread(Sub()
+                       Dim main As Full = StartWithDiamond()
+                       AnswerDialogs(Sub(dialog)
+                                         Dim settings As Setting = dialog
+                                         settings.Button3.PerformClick()
+                                         settings.TrackBar1.Value = -2
+                                         settings.Button1.PerformClick()
+                                     End Sub,
+                                     Sub(notice) notice.Close())
+                       Click(main.PictureBox6)
+                       Assert.True(WaitFor(Function() main.IsDisposed))
+                       Assert.Equal(-2, New IniFile(Path.Combine(App_Path(), "Settings.ini")).GetInteger("Settings", "Drift", 0))
+                   End Sub)
+    End Sub
 End Class
