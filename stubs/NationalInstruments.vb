@@ -1,7 +1,9 @@
 ' STAND-IN for the National Instruments Measurement Studio UI controls, which cannot be had here.
 ' Only the members that OBLEMEX's forms use: plots keep their data for real and are drawn as plain
-' lines over their axes' ranges, cursors as crosshairs, the tank as a filled bar. The library's
-' mouse zoom and pan are not rebuilt. Enums carry the numbers that the designers cast.
+' lines over their axes' ranges (autoscaled where the axis Mode says so), cursors as crosshairs with
+' their labels, the tank as a filled bar; the graph redraws when its data, ranges or cursors
+' change. A mouse drag zooms, pans or moves a cursor as the graph's interaction mode says.
+' Enums carry the numbers that the designers cast.
 Imports System.ComponentModel
 
 Namespace NationalInstruments.UI
@@ -145,7 +147,55 @@ Namespace NationalInstruments.UI
         Public Property LabelVisible As Boolean = True
     End Class
 
+    ''' <summary>A plot, axis or cursor: it redraws the graph that holds it when it changes.</summary>
+    Public MustInherit Class GraphPart
+        Private shown As Boolean = True
+        Friend Property Graph As WindowsForms.ScatterGraph
+
+        Public Property Visible As Boolean
+            Get
+                Return shown
+            End Get
+            Set(ByVal value As Boolean)
+                shown = value
+                Redraw()
+            End Set
+        End Property
+
+        Protected Sub Redraw()
+            If Graph IsNot Nothing Then Graph.Invalidate()
+        End Sub
+    End Class
+
+    ''' <summary>A graph's plots, axes or cursors; AddRange as the designers call it.</summary>
+    Public Class GraphPartCollection(Of T As GraphPart)
+        Inherits ObjectModel.Collection(Of T)
+
+        Private ReadOnly graph As WindowsForms.ScatterGraph
+
+        Friend Sub New(ByVal graph As WindowsForms.ScatterGraph)
+            Me.graph = graph
+        End Sub
+
+        Public Sub AddRange(ByVal parts As T())
+            For Each part As T In parts
+                Add(part)
+            Next
+        End Sub
+
+        Protected Overrides Sub InsertItem(ByVal index As Integer, ByVal part As T)
+            part.Graph = graph
+            MyBase.InsertItem(index, part)
+            graph.Invalidate()
+        End Sub
+    End Class
+
+    ''' <summary>An axis; in AutoScale mode its Range runs from the smallest to the largest value
+    ''' of the visible plots on it.</summary>
     Public MustInherit Class Axis
+        Inherits GraphPart
+
+        Private fixedRange As New Range(0, 10)
         Public Property AutoMinorDivisionFrequency As Integer
         Public Property Caption As String
         Public Property CaptionFont As Font
@@ -154,20 +204,46 @@ Namespace NationalInstruments.UI
         Public Property MajorDivisions As New ScaleLabeledDivisions
         Public Property MinorDivisions As New ScaleDivisions
         Public Property Mode As AxisMode
-        Public Property Range As New Range(0, 10)
+
+        Public Property Range As Range
+            Get
+                If Mode = AxisMode.AutoScale AndAlso Graph IsNot Nothing Then
+                    Dim values As Double() = Graph.Plots.Where(Function(plot) plot.Visible).SelectMany(AddressOf ValuesOn).ToArray()
+                    If values.Length > 0 Then Return New Range(values.Min(), values.Max())
+                End If
+                Return fixedRange
+            End Get
+            Set(ByVal value As Range)
+                fixedRange = value
+                Redraw()
+            End Set
+        End Property
+
+        ''' <summary>The plot's values along this axis, or none when the plot is on another axis.</summary>
+        Friend MustOverride Function ValuesOn(ByVal plot As XYPlot) As Double()
     End Class
 
     Public Class XAxis
         Inherits Axis
+
+        Friend Overrides Function ValuesOn(ByVal plot As XYPlot) As Double()
+            Return If(If(plot.XAxis, Graph.XAxes(0)) Is Me, plot.GetXData(), {})
+        End Function
     End Class
 
     Public Class YAxis
         Inherits Axis
         Public Property EditRangeNumericFormatMode As NumericFormatMode
+
+        Friend Overrides Function ValuesOn(ByVal plot As XYPlot) As Double()
+            Return If(If(plot.YAxis, Graph.YAxes(0)) Is Me, plot.GetYData(), {})
+        End Function
     End Class
 
     ''' <summary>A plot that keeps its points: PlotXY replaces them, PlotXYAppend adds to them.</summary>
     Public Class XYPlot
+        Inherits GraphPart
+
         Private ReadOnly xs As New List(Of Double)
         Private ReadOnly ys As New List(Of Double)
 
@@ -176,7 +252,6 @@ Namespace NationalInstruments.UI
         Public Property LineColor As Color = Color.White
         Public Property LineColorPrecedence As ColorPrecedence
         Public Property LineWidth As Single = 1
-        Public Property Visible As Boolean = True
         Public Property XAxis As XAxis
         Public Property YAxis As YAxis
 
@@ -189,16 +264,19 @@ Namespace NationalInstruments.UI
             Dim count As Integer = Math.Min(xData.Length, yData.Length)
             xs.AddRange(xData.Take(count))
             ys.AddRange(yData.Take(count))
+            Redraw()
         End Sub
 
         Public Sub PlotXYAppend(ByVal x As Double, ByVal y As Double)
             xs.Add(x)
             ys.Add(y)
+            Redraw()
         End Sub
 
         Public Sub ClearData()
             xs.Clear()
             ys.Clear()
+            Redraw()
         End Sub
 
         Public Function GetXData() As Double()
@@ -216,9 +294,12 @@ Namespace NationalInstruments.UI
         Public Property FillToBaseStyle As FillStyle
     End Class
 
+    ''' <summary>A crosshair at XPosition, YPosition, with a label of both when LabelVisible.</summary>
     Public Class XYCursor
+        Inherits GraphPart
         Implements ISupportInitialize
 
+        Private x, y As Double
         Public Property Color As Color = Color.Red
         Public Property LineStyle As LineStyle
         Public Property Plot As XYPlot
@@ -227,13 +308,30 @@ Namespace NationalInstruments.UI
         Public Property SnapMode As CursorSnapMode
         Public Property VerticalCrosshairMode As CursorCrosshairMode
         Public Property HorizontalCrosshairMode As CursorCrosshairMode
-        Public Property Visible As Boolean = True
-        Public Property XPosition As Double
-        Public Property YPosition As Double
         Public Property LabelFont As Font
         Public Property LabelVisible As Boolean
         Public Property LabelXFormat As FormatString
         Public Property LabelYFormat As FormatString
+
+        Public Property XPosition As Double
+            Get
+                Return x
+            End Get
+            Set(ByVal value As Double)
+                x = value
+                Redraw()
+            End Set
+        End Property
+
+        Public Property YPosition As Double
+            Get
+                Return y
+            End Get
+            Set(ByVal value As Double)
+                y = value
+                Redraw()
+            End Set
+        End Property
 
         Public Sub BeginInit() Implements ISupportInitialize.BeginInit
         End Sub
@@ -242,11 +340,20 @@ Namespace NationalInstruments.UI
         End Sub
     End Class
 
-    ''' <summary>Maps a value inside a range onto a span of pixels.</summary>
+    ''' <summary>Maps a value inside a range onto a span of pixels, and back.</summary>
     Friend Module Scale
         Friend Function ToPixel(ByVal value As Double, ByVal range As Range, ByVal start As Single, ByVal length As Single) As Single
             If range.Maximum = range.Minimum Then Return start
             Return CSng(start + (value - range.Minimum) / (range.Maximum - range.Minimum) * length)
+        End Function
+
+        Friend Function ToValue(ByVal pixel As Single, ByVal range As Range, ByVal start As Single, ByVal length As Single) As Double
+            Return range.Minimum + (pixel - start) / length * (range.Maximum - range.Minimum)
+        End Function
+
+        ''' <summary>A value as a label shows it: in the label's format, else in up to six digits.</summary>
+        Friend Function Label(ByVal value As Double, ByVal format As FormatString) As String
+            Return value.ToString(If(format Is Nothing, "G6", format.Format))
         End Function
     End Module
 
@@ -270,13 +377,28 @@ Namespace NationalInstruments.UI.WindowsForms
         End Sub
     End Class
 
+    ''' <summary>A graph of plots over one X and one Y axis. A left-button drag zooms to the dragged
+    ''' rectangle or pans (ZoomAndPan, by InteractionModeDefault), or moves the nearest visible
+    ''' cursor (DragCursor); ResetZoomPan gives back the axes as they were before the first zoom or pan.</summary>
     Public Class ScatterGraph
         Inherits InitializedControl
 
-        Public ReadOnly Property Plots As New List(Of ScatterPlot)
-        Public ReadOnly Property XAxes As New List(Of XAxis)
-        Public ReadOnly Property YAxes As New List(Of YAxis)
-        Public ReadOnly Property Cursors As New List(Of XYCursor)
+        Private dragFrom As Point
+        Private dragging As Boolean
+        Private draggedCursor As XYCursor
+        Private beforeZoom As List(Of (Axis As Axis, Mode As AxisMode, Range As Range))
+
+        Public Sub New()
+            Plots = New GraphPartCollection(Of ScatterPlot)(Me)
+            XAxes = New GraphPartCollection(Of XAxis)(Me)
+            YAxes = New GraphPartCollection(Of YAxis)(Me)
+            Cursors = New GraphPartCollection(Of XYCursor)(Me)
+        End Sub
+
+        Public ReadOnly Property Plots As GraphPartCollection(Of ScatterPlot)
+        Public ReadOnly Property XAxes As GraphPartCollection(Of XAxis)
+        Public ReadOnly Property YAxes As GraphPartCollection(Of YAxis)
+        Public ReadOnly Property Cursors As GraphPartCollection(Of XYCursor)
         Public Property Border As Border
         Public Property PlotAreaBorder As Border
         Public Property PlotAreaColor As Color
@@ -284,8 +406,13 @@ Namespace NationalInstruments.UI.WindowsForms
         Public Property InteractionModeDefault As GraphDefaultInteractionMode
         Public Property ZoomAnimation As Boolean
 
-        ''' <summary>Mouse zoom and pan are not rebuilt, so there is nothing to undo.</summary>
         Public Sub ResetZoomPan()
+            If beforeZoom Is Nothing Then Exit Sub
+            For Each saved In beforeZoom
+                saved.Axis.Range = saved.Range
+                saved.Axis.Mode = saved.Mode
+            Next
+            beforeZoom = Nothing
         End Sub
 
         Public Function ToImage() As Bitmap
@@ -297,6 +424,78 @@ Namespace NationalInstruments.UI.WindowsForms
             Return image
         End Function
 
+        Private ReadOnly Property PlotArea As RectangleF
+            Get
+                Return New RectangleF(40, 10, Width - 50, Height - 35)
+            End Get
+        End Property
+
+        ''' <summary>The value on the axis under a point of the control.</summary>
+        Private Function ValueAt(ByVal axis As Axis, ByVal point As PointF) As Double
+            Dim area As RectangleF = PlotArea
+            If TypeOf axis Is XAxis Then Return ToValue(point.X, axis.Range, area.Left, area.Width)
+            Return ToValue(point.Y, axis.Range, area.Bottom, -area.Height)
+        End Function
+
+        ''' <summary>Gives each axis the fixed range between its values under the two points.</summary>
+        Private Sub SetRanges(ByVal corner1 As PointF, ByVal corner2 As PointF)
+            Dim axes As List(Of Axis) = XAxes.Cast(Of Axis).Concat(YAxes).ToList()
+            If beforeZoom Is Nothing Then beforeZoom = axes.Select(Function(a) (a, a.Mode, a.Range)).ToList()
+            For Each axis As Axis In axes
+                Dim value1 As Double = ValueAt(axis, corner1)
+                Dim value2 As Double = ValueAt(axis, corner2)
+                axis.Mode = AxisMode.Fixed
+                axis.Range = New Range(Math.Min(value1, value2), Math.Max(value1, value2))
+            Next
+        End Sub
+
+        ''' <summary>Puts the cursor under the point, or on the nearest point of its plot when it snaps to it.</summary>
+        Private Sub MoveCursor(ByVal cursor As XYCursor, ByVal point As PointF)
+            Dim x As Double = ValueAt(XAxes(0), point)
+            Dim y As Double = ValueAt(YAxes(0), point)
+            Dim xData As Double() = If(cursor.Plot Is Nothing, {}, cursor.Plot.GetXData())
+            If cursor.SnapMode = CursorSnapMode.ToPlot AndAlso xData.Length > 0 Then
+                Dim nearest As Integer = Enumerable.Range(0, xData.Length).OrderBy(Function(i) Math.Abs(xData(i) - x)).First()
+                x = xData(nearest)
+                y = cursor.Plot.GetYData()(nearest)
+            End If
+            cursor.XPosition = x
+            cursor.YPosition = y
+        End Sub
+
+        Protected Overrides Sub OnMouseDown(ByVal e As MouseEventArgs)
+            MyBase.OnMouseDown(e)
+            If e.Button <> MouseButtons.Left OrElse XAxes.Count = 0 OrElse YAxes.Count = 0 Then Exit Sub
+            dragFrom = e.Location
+            dragging = True
+            Dim area As RectangleF = PlotArea
+            draggedCursor = Cursors.Where(Function(c) c.Visible).
+                OrderBy(Function(c) Math.Abs(ToPixel(c.XPosition, XAxes(0).Range, area.Left, area.Width) - e.X)).FirstOrDefault()
+        End Sub
+
+        Protected Overrides Sub OnMouseMove(ByVal e As MouseEventArgs)
+            MyBase.OnMouseMove(e)
+            If Not dragging Then Exit Sub
+            If (InteractionMode And GraphInteractionModes.DragCursor) <> 0 Then
+                If draggedCursor IsNot Nothing Then MoveCursor(draggedCursor, e.Location)
+            ElseIf (InteractionMode And GraphInteractionModes.ZoomAndPan) <> 0 AndAlso InteractionModeDefault = GraphDefaultInteractionMode.Pan Then
+                Dim area As RectangleF = PlotArea
+                Dim shift As New SizeF(dragFrom.X - e.X, dragFrom.Y - e.Y)
+                SetRanges(area.Location + shift, New PointF(area.Right, area.Bottom) + shift)
+                dragFrom = e.Location
+            End If
+        End Sub
+
+        Protected Overrides Sub OnMouseUp(ByVal e As MouseEventArgs)
+            MyBase.OnMouseUp(e)
+            If dragging AndAlso (InteractionMode And GraphInteractionModes.ZoomAndPan) <> 0 AndAlso
+                InteractionModeDefault = GraphDefaultInteractionMode.Zoom AndAlso
+                e.X <> dragFrom.X AndAlso e.Y <> dragFrom.Y Then
+                SetRanges(dragFrom, e.Location)
+            End If
+            dragging = False
+        End Sub
+
         Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
             MyBase.OnPaint(e)
             Draw(e.Graphics)
@@ -304,8 +503,10 @@ Namespace NationalInstruments.UI.WindowsForms
 
         Private Sub Draw(ByVal g As Graphics)
             If XAxes.Count = 0 OrElse YAxes.Count = 0 Then Exit Sub
-            Dim area As New RectangleF(40, 10, Width - 50, Height - 35)
+            Dim area As RectangleF = PlotArea
             If PlotAreaBorder = Border.Solid Then g.DrawRectangle(Pens.Black, area.X, area.Y, area.Width, area.Height)
+            DrawEnds(g, XAxes(0), New PointF(area.Left, area.Bottom + 2), New PointF(area.Right - 50, area.Bottom + 2))
+            DrawEnds(g, YAxes(0), New PointF(0, area.Bottom - 12), New PointF(0, area.Top))
             For Each plot As ScatterPlot In Plots
                 Dim xData As Double() = plot.GetXData()
                 If Not plot.Visible OrElse xData.Length < 2 Then Continue For
@@ -327,11 +528,25 @@ Namespace NationalInstruments.UI.WindowsForms
                 If Not cursor.Visible Then Continue For
                 Dim x As Single = ToPixel(cursor.XPosition, XAxes(0).Range, area.Left, area.Width)
                 Dim y As Single = ToPixel(cursor.YPosition, YAxes(0).Range, area.Bottom, -area.Height)
-                Using pen As New Pen(cursor.Color)
+                Using pen As New Pen(cursor.Color), text As New SolidBrush(cursor.Color)
                     g.DrawLine(pen, x, area.Top, x, area.Bottom)
                     g.DrawLine(pen, area.Left, y, area.Right, y)
+                    If cursor.LabelVisible Then
+                        g.DrawString(Label(cursor.XPosition, cursor.LabelXFormat) & ", " & Label(cursor.YPosition, cursor.LabelYFormat),
+                                     If(cursor.LabelFont, Font), text, x + 4, y - 16)
+                    End If
                 End Using
             Next
+        End Sub
+
+        ''' <summary>Writes the two ends of the axis's range as numbers at the given places.</summary>
+        Private Sub DrawEnds(ByVal g As Graphics, ByVal axis As Axis, ByVal minimumAt As PointF, ByVal maximumAt As PointF)
+            Dim labels As ScaleLabeledDivisions = axis.MajorDivisions
+            If Not labels.LabelVisible Then Exit Sub
+            Using text As New SolidBrush(labels.LabelForeColor)
+                g.DrawString(Label(axis.Range.Minimum, labels.LabelFormat), If(labels.LabelFont, Font), text, minimumAt)
+                g.DrawString(Label(axis.Range.Maximum, labels.LabelFormat), If(labels.LabelFont, Font), text, maximumAt)
+            End Using
         End Sub
     End Class
 

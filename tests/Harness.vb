@@ -138,6 +138,14 @@ Module Harness
         GetType(Control).GetMethod(eventName, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(control, {EventArgs.Empty})
     End Sub
 
+    ''' <summary>A left-button drag across a control, as the mouse makes it.</summary>
+    Sub Drag(ByVal control As Control, ByVal start As Point, ByVal finish As Point)
+        For Each [step] In {("OnMouseDown", start), ("OnMouseMove", finish), ("OnMouseUp", finish)}
+            GetType(Control).GetMethod([step].Item1, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).
+                Invoke(control, {New MouseEventArgs(MouseButtons.Left, 1, [step].Item2.X, [step].Item2.Y, 0)})
+        Next
+    End Sub
+
     ''' <summary>Answers, as a person would, each of the next dialogs as it shows (a dialog is
     ''' modal, so the test cannot act on it from the line that opens it). The answer is posted, so
     ''' a dialog it opens in turn is answered from that dialog's own message loop. Disposing the

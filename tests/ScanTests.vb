@@ -22,6 +22,9 @@ Public Class ScanTests
                        Assert.Equal(511, x.Length)
                        Dim y As Double() = plot.GetYData()
                        Assert.Equal(414, x(Array.IndexOf(y, y.Max())))
+                       ' The Y axis autoscales to the plotted spectrum.
+                       Dim yRange As NationalInstruments.UI.Range = main.ScatterGraph1.YAxes(0).Range
+                       Assert.Equal({y.Min(), y.Max()}, {yRange.Minimum, yRange.Maximum})
                    End Sub)
     End Sub
 
