@@ -133,16 +133,20 @@ Module Harness
         Return condition()
     End Function
 
+    ''' <summary>Raises a control's event through its protected On method, as the input does.</summary>
+    Sub Raise(ByVal control As Control, ByVal onMethod As String, ByVal args As EventArgs)
+        GetType(Control).GetMethod(onMethod, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(control, {args})
+    End Sub
+
     ''' <summary>Raises a control's Click (or DoubleClick) as a user's click does.</summary>
     Sub Click(ByVal control As Control, Optional ByVal eventName As String = "OnClick")
-        GetType(Control).GetMethod(eventName, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(control, {EventArgs.Empty})
+        Raise(control, eventName, EventArgs.Empty)
     End Sub
 
     ''' <summary>A left-button drag across a control, as the mouse makes it.</summary>
     Sub Drag(ByVal control As Control, ByVal start As Point, ByVal finish As Point)
         For Each [step] In {("OnMouseDown", start), ("OnMouseMove", finish), ("OnMouseUp", finish)}
-            GetType(Control).GetMethod([step].Item1, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).
-                Invoke(control, {New MouseEventArgs(MouseButtons.Left, 1, [step].Item2.X, [step].Item2.Y, 0)})
+            Raise(control, [step].Item1, New MouseEventArgs(MouseButtons.Left, 1, [step].Item2.X, [step].Item2.Y, 0))
         Next
     End Sub
 
