@@ -58,11 +58,11 @@ Partial Public Class Full
             splineData = New Double(LVList1 - oldWavelength) {}
             splineData = spectralMath.cubicSpline(wavelengths, yDat, intervals)
             'derivate data
-            yDat2 = spectralMath.derivative(wavelengths, yDat2, 1)
+            yDat2 = spectralMath.derivative(intervals, splineData, 1)
 
             ' Plot 1 shows the derivative that the sign tests read. It was cleared at the start of
             ' this call, so it always shows the current scan.
-            ScatterGraph1.Plots(1).PlotXY(wavelengths, yDat2)
+            ScatterGraph1.Plots(1).PlotXY(intervals, yDat2)
 
             DiamondPattern1 = True
             ' Every wavelength is turned into an array index by subtracting LeftRedB. For example,

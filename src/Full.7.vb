@@ -61,8 +61,11 @@ Partial Public Class Full
 
         Dim NatDimY(MaxXSaturated - MinXSaturated) As Double
         NatDimY = spectralMath.cubicSpline(PLX, PLY, NatDimX)
-        PLDerivatives = spectralMath.derivative(PLX, PLDerivatives, 1)
-        ScatterGraph1.Plots(1).PlotXY(PLX, PLDerivatives)
+        ' The slopes and intensities below are read at nanometre offsets, so both come from the
+        ' 1 nm grid.
+        PLY = NatDimY
+        PLDerivatives = spectralMath.derivative(NatDimX, NatDimY, 1)
+        ScatterGraph1.Plots(1).PlotXY(NatDimX, PLDerivatives)
 
         NullRegion = True
 

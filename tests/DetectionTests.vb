@@ -1,10 +1,10 @@
 Imports OBLEMEX
 
 ''' <summary>The rules of DoNatDiamPLAnalysis, fed as the scan loop feeds it: plot 0 holds the
-''' spectrum on the 1 nm grid and MaxUV the UV seen by the probe.</summary>
+''' spectrum (on the 1 nm grid unless a test says otherwise) and MaxUV the UV seen by the probe.</summary>
 Public Class DetectionTests
-    Private Shared Sub Analyse(ByVal main As Full, ByVal counts As Func(Of Double, Double), ByVal uv As Double, ByVal times As Integer)
-        Dim x As Double() = Enumerable.Range(340, 511).Select(Function(v) CDbl(v)).ToArray()
+    Private Shared Sub Analyse(ByVal main As Full, ByVal counts As Func(Of Double, Double), ByVal uv As Double, ByVal times As Integer, Optional ByVal stepNm As Double = 1)
+        Dim x As Double() = Enumerable.Range(0, CInt(510 / stepNm) + 1).Select(Function(i) 340 + i * stepNm).ToArray()
         main.ScatterGraph1.Plots(0).PlotXY(x, x.Select(counts).ToArray())
         MaxUV = uv
         For i As Integer = 1 To times
@@ -27,6 +27,9 @@ Public Class DetectionTests
                        Analyse(main, AddressOf Diamond, 0, 1)
                        Assert.Equal(1, Conclusion)
                        Assert.Equal("Pass", main.LabelSacnning.Text.Trim())
+                       Assert.Contains("Result: N3: 111111111", main.LabelDebug.Text)
+                       ' The slopes are read on the 1 nm grid, however densely the spectrum is sampled.
+                       Analyse(main, AddressOf Diamond, 0, 1, 0.5)
                        Assert.Contains("Result: N3: 111111111", main.LabelDebug.Text)
                    End Sub)
     End Sub
