@@ -169,17 +169,18 @@ Partial Public Class Full
                     Dim i As Integer
                     Dim ArrWL(), ArrIS() As Double
                     Dim WLArray() As Object
-                    For i = 0 To UBound(DataLines) - 1
+                    For i = 0 To UBound(DataLines)
                         strLine = DataLines(i)
                         strLine = Replace(strLine, vbLf, "")
                         strLine = Replace(strLine, vbCrLf, "")
                         strLine = Replace(strLine, vbCr, "")
                         strLine = Trim(strLine)
                         ' A line starting with "#EOF" ends parsing; every other line starting with
-                        ' "#" is skipped as a comment.
-                        If Strings.Left(strLine, 11) = "#EOF" Then
+                        ' "#" is skipped as a comment, and so is a line with neither a comma nor a
+                        ' tab.
+                        If Strings.Left(strLine, 4) = "#EOF" Then
                             Exit For
-                        ElseIf Strings.Left(strLine, 1) <> "#" Then
+                        ElseIf Strings.Left(strLine, 1) <> "#" AndAlso (InStr(strLine, ",") > 0 OrElse InStr(strLine, vbTab) > 0) Then
                             ReDim Preserve ArrWL(n)
                             ReDim Preserve ArrIS(n)
                             ' The delimiter is a comma if one is present, otherwise a tab. Field 0
@@ -199,7 +200,7 @@ Partial Public Class Full
                     Dim NormArrIS(), MaxIS As Double
                     ReDim NormArrIS(UBound(ArrIS))
                     MaxIS = 0
-                    For i = 0 To UBound(ArrIS) - 1
+                    For i = 0 To UBound(ArrIS)
                         If ArrWL(i) > 409 And ArrWL(i) < 1000 Then
                             If ArrIS(i) > MaxIS Then MaxIS = ArrIS(i)
                         End If
@@ -219,7 +220,7 @@ Partial Public Class Full
                     Dim ArrWL2(), ArrNIS2() As Double
                     ReDim ArrWL2(n2)
                     ReDim ArrNIS2(n2)
-                    For i = 0 To UBound(ArrWL) - 1
+                    For i = 0 To UBound(ArrWL)
                         ' Only points strictly inside 409–1000 are plotted, matching the band used
                         ' to find both peaks.
                         If ArrWL(i) > 409 And ArrWL(i) < 1000 Then

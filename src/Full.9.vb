@@ -223,19 +223,19 @@ Partial Public Class Full
             Dim LineCount As Integer = 0
             Dim linee As String
 
-            For i As Integer = 0 To UBound(lines) - 1
+            For i As Integer = 0 To UBound(lines)
                 linee = lines(i)
                 linee = Replace(linee, vbLf, "")
                 linee = Replace(linee, vbCrLf, "")
                 linee = Replace(linee, vbCr, "")
                 linee = Trim(linee)
 
-                ' Matches only a line that is exactly #EOF after trimming, because Left returns
-                ' the whole string when it is shorter. Lines after it are ignored.
-                If Strings.Left(linee, 11) = "#EOF" Then Exit For
+                ' A line starting with #EOF ends the data. Lines after it are ignored.
+                If Strings.Left(linee, 4) = "#EOF" Then Exit For
 
-                ' Every other line, blank ones included, is read as an X,Y point.
-                If Not Strings.Left(linee, 1) = "#" Then
+                ' Every other line holding a comma or a tab is read as an X,Y point; blank lines
+                ' and "#" comments are skipped.
+                If Not Strings.Left(linee, 1) = "#" AndAlso (InStr(linee, ",") > 0 OrElse InStr(linee, vbTab) > 0) Then
                     ReDim Preserve Xml(LineCount)
                     ReDim Preserve Yml(LineCount)
 

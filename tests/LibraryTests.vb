@@ -10,10 +10,15 @@ Public Class LibraryTests
         File.WriteAllText(Path.Combine(LibraryFolder, "EXA_Ref.txt"), String.Join(vbCrLf,
             "# name;file;memo", "Ruby;ruby.txt;Red", "Diamond, natural;natural.txt;N3", "Diamond, brown;brown.txt;Brown",
             "Synth. diamond HPHT;hpht.txt;Grown", "Emerald;emerald.txt;Green", ""))
-        File.WriteAllText(Path.Combine(LibraryFolder, "natural.txt"), "# reference" & vbCrLf & String.Join(vbCrLf,
-            Enumerable.Range(400, 401).Select(Function(wl) FormattableString.Invariant($"{wl},{Peak(wl, 420, 1.5, 3)}"))) & vbCrLf & "#EOF" & vbCrLf)
+        WriteReference("natural.txt", "# reference", 420, 1.5)
         Return StartWithDiamond("LibPath=" & LibraryFolder)
     End Function
+
+    ''' <summary>A reference spectrum from 400 to 800 nm with one peak, after the given first lines.</summary>
+    Private Shared Sub WriteReference(ByVal name As String, ByVal firstLines As String, ByVal centre As Double, ByVal height As Double)
+        File.WriteAllText(Path.Combine(LibraryFolder, name), firstLines & vbCrLf & String.Join(vbCrLf,
+            Enumerable.Range(400, 401).Select(Function(wl) FormattableString.Invariant($"{wl},{Peak(wl, centre, height, 3)}"))) & vbCrLf & "#EOF" & vbCrLf)
+    End Sub
 
     Private Shared Function Rows(ByVal main As Full) As String()
         Return main.ListView1.Items.Cast(Of ListViewItem).Select(Function(item) item.Text).ToArray()
@@ -48,6 +53,14 @@ Public Class LibraryTests
                        Click(main.ListView1, "OnDoubleClick")
                        Assert.Equal(1.5, main.ScatterGraph1.Plots(0).GetYData().Max(), 6)
                        Assert.Equal(401, main.ScatterGraph1.Plots(0).GetXData().Length)
+                       ' A blank line in a reference is passed over, by the overlay and the opened spectrum alike.
+                       WriteReference("brown.txt", "# reference" & vbCrLf, 430, 2)
+                       main.Button1.PerformClick()
+                       overlay = main.ScatterGraph1.Plots(3).GetYData()
+                       Assert.Equal(1.5, overlay.Max(), 6)
+                       Assert.Equal(430.0, main.ScatterGraph1.Plots(3).GetXData()(Array.IndexOf(overlay, overlay.Max())))
+                       Click(main.ListView1, "OnDoubleClick")
+                       Assert.Equal(2.0, main.ScatterGraph1.Plots(0).GetYData().Max(), 6)
                    End Sub)
     End Sub
 
