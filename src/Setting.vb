@@ -75,9 +75,10 @@ Public Class Setting
             End If
         End If
 
-        ' Opening the panel is enough to write the drift and shut the main window down, even if
-        ' the trackbar never moved.
-        If GroupBoxAdvanced.Visible Then
+        ' With the panel open, a drift that differs from the saved one is written and the main
+        ' window shut down. DriftChanged cannot tell this: the scan loop clears it once it has
+        ' applied the new drift.
+        If GroupBoxAdvanced.Visible And TextBoxDrift.Text <> ini.GetInteger("Settings", "Drift", 0) Then
             ini.WriteInteger("Settings", "Drift", TextBoxDrift.Text)
             Full.BackgroundWorker1.CancelAsync()
             Full.Tank1.Value = 0

@@ -80,6 +80,22 @@ Public Class SaveAndSettingTests
     End Sub
 
     <Fact>
+    Public Sub SettingsOkWithTheAdvancedPartOnlyOpenedKeepsRunning()
+        OnUiThread(Sub()
+                       Dim main As Full = StartWithDiamond()
+                       Using AnswerDialogs(Sub(dialog)
+                                               Dim settings As Setting = dialog
+                                               settings.Button3.PerformClick()
+                                               settings.Button1.PerformClick()
+                                           End Sub,
+                                           Sub(notice) notice.Close())
+                           Click(main.PictureBox6)
+                       End Using
+                       Assert.False(WaitFor(Function() main.IsDisposed, 2))
+                   End Sub)
+    End Sub
+
+    <Fact>
     Public Sub SettingsOkWithTheAdvancedPartWritesDriftAndShutsDown()
         OnUiThread(Sub()
                        Dim main As Full = StartWithDiamond()
