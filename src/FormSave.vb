@@ -54,16 +54,18 @@ Public Class FormSave
                 ys = Full.ScatterGraph1.Plots.Item(0).GetYData
                 xs = Full.ScatterGraph1.Plots.Item(0).GetXData
                 For i = 0 To UBound(xs)
-                    ' Each data line is "x,y", with each value converted by & under the current
-                    ' culture.
-                    myWriter.WriteLine(xs(i) & "," & ys(i))
+                    ' Each data line is "x,y", each value written with a dot decimal whatever the
+                    ' culture, as the program's readers (Val) take it.
+                    myWriter.WriteLine(Convert.ToString(xs(i), Globalization.CultureInfo.InvariantCulture) & "," & Convert.ToString(ys(i), Globalization.CultureInfo.InvariantCulture))
                 Next i
                 myWriter.WriteLine("#EOF")
                 myWriter.Close()
 
             Catch ex As Exception
-                ' Any failure while writing leaves the handler at once. The saved-spectra list is
-                ' not refreshed and the dialog stays open.
+                ' Any failure while writing closes what was written, is shown and leaves the
+                ' handler. The saved-spectra list is not refreshed and the dialog stays open.
+                If myWriter IsNot Nothing Then myWriter.Close()
+                MsgBox(ex.Message)
                 Exit Sub
             End Try
         End If
@@ -192,31 +194,35 @@ Public Class FormSave
                 ' and caption change has to be applied before this line.
                 bmp = Full.ScatterGraph1.ToImage
 
-                If SaveFileDialog1.FilterIndex = 1 Then
-                    bmp.Save(SaveFileDialog1.FileName, Imaging.ImageFormat.Png)
-                End If
+                Try
+                    If SaveFileDialog1.FilterIndex = 1 Then
+                        bmp.Save(SaveFileDialog1.FileName, Imaging.ImageFormat.Png)
+                    End If
 
-                If SaveFileDialog1.FilterIndex = 2 Then
-                    bmp.Save(SaveFileDialog1.FileName, Imaging.ImageFormat.Jpeg)
-                End If
+                    If SaveFileDialog1.FilterIndex = 2 Then
+                        bmp.Save(SaveFileDialog1.FileName, Imaging.ImageFormat.Jpeg)
+                    End If
 
-                If SaveFileDialog1.FilterIndex = 3 Then
-                    bmp.Save(SaveFileDialog1.FileName, Imaging.ImageFormat.Gif)
-                End If
+                    If SaveFileDialog1.FilterIndex = 3 Then
+                        bmp.Save(SaveFileDialog1.FileName, Imaging.ImageFormat.Gif)
+                    End If
 
-                If SaveFileDialog1.FilterIndex = 4 Then
-                    bmp.Save(SaveFileDialog1.FileName, Imaging.ImageFormat.Tiff)
-                End If
+                    If SaveFileDialog1.FilterIndex = 4 Then
+                        bmp.Save(SaveFileDialog1.FileName, Imaging.ImageFormat.Tiff)
+                    End If
+                Finally
+                    ' Even when the save fails, the picture is released and the graph restored.
+                    bmp.Dispose()
+                    If LibraryExists And WasteMode Then
+                        Full.ScatterGraph1.Width = Full.ScatterGraph1.Width - PauseGraphShift
+                    End If
 
-                If LibraryExists And WasteMode Then
-                    Full.ScatterGraph1.Width = Full.ScatterGraph1.Width - PauseGraphShift
-                End If
-
-                ChangeImageBack()
-                ' Captions are shown only while the image is taken and are hidden again for the
-                ' live graph.
-                Full.ScatterGraph1.XAxes(0).CaptionVisible = False
-                Full.ScatterGraph1.YAxes(0).CaptionVisible = False
+                    ChangeImageBack()
+                    ' Captions are shown only while the image is taken and are hidden again for the
+                    ' live graph.
+                    Full.ScatterGraph1.XAxes(0).CaptionVisible = False
+                    Full.ScatterGraph1.YAxes(0).CaptionVisible = False
+                End Try
 
                 'get the directory and file path
                 SaveFileDialog1.RestoreDirectory = True
@@ -276,27 +282,31 @@ Public Class FormSave
 
                 bmp = Full.ScatterGraph1.ToImage
 
-                If SaveFileDialog1.FilterIndex = 1 Then
-                    bmp.Save(SaveFileDialog1.FileName, Imaging.ImageFormat.Png)
-                End If
+                Try
+                    If SaveFileDialog1.FilterIndex = 1 Then
+                        bmp.Save(SaveFileDialog1.FileName, Imaging.ImageFormat.Png)
+                    End If
 
-                If SaveFileDialog1.FilterIndex = 2 Then
-                    bmp.Save(SaveFileDialog1.FileName, Imaging.ImageFormat.Jpeg)
-                End If
+                    If SaveFileDialog1.FilterIndex = 2 Then
+                        bmp.Save(SaveFileDialog1.FileName, Imaging.ImageFormat.Jpeg)
+                    End If
 
-                If SaveFileDialog1.FilterIndex = 3 Then
-                    bmp.Save(SaveFileDialog1.FileName, Imaging.ImageFormat.Gif)
-                End If
+                    If SaveFileDialog1.FilterIndex = 3 Then
+                        bmp.Save(SaveFileDialog1.FileName, Imaging.ImageFormat.Gif)
+                    End If
 
-                If SaveFileDialog1.FilterIndex = 4 Then
-                    bmp.Save(SaveFileDialog1.FileName, Imaging.ImageFormat.Tiff)
-                End If
-
-                If LibraryExists And WasteMode Then
-                    Full.ScatterGraph1.Width = Full.ScatterGraph1.Width - PauseGraphShift
-                End If
-                Full.ScatterGraph1.XAxes(0).CaptionVisible = False
-                Full.ScatterGraph1.YAxes(0).CaptionVisible = False
+                    If SaveFileDialog1.FilterIndex = 4 Then
+                        bmp.Save(SaveFileDialog1.FileName, Imaging.ImageFormat.Tiff)
+                    End If
+                Finally
+                    ' Even when the save fails, the picture is released and the graph restored.
+                    bmp.Dispose()
+                    If LibraryExists And WasteMode Then
+                        Full.ScatterGraph1.Width = Full.ScatterGraph1.Width - PauseGraphShift
+                    End If
+                    Full.ScatterGraph1.XAxes(0).CaptionVisible = False
+                    Full.ScatterGraph1.YAxes(0).CaptionVisible = False
+                End Try
 
                 'get the directory and file path
                 SaveFileDialog1.RestoreDirectory = True
