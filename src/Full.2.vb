@@ -180,9 +180,9 @@ Partial Public Class Full
             Dim PayloadIndex As Integer = 0
             Dim currentLine As String
 
-            ' The piece after the final CR is skipped; it is empty when the file ends with a line
-            ' break, otherwise its value is dropped.
-            For i = 0 To UBound(lines) - 1
+            ' The piece after the final CR is read too; it is empty when the file ends with a line
+            ' break.
+            For i = 0 To UBound(lines)
 
                 currentLine = lines(i)
                 currentLine = Replace(currentLine, Constants.vbLf, "")
@@ -190,9 +190,8 @@ Partial Public Class Full
                 currentLine = Replace(currentLine, Constants.vbCr, "")
                 currentLine = Trim(currentLine)
 
-                ' Lines starting with # are comments; a blank line does not start with # and adds
-                ' a value of 0.
-                If Strings.Left(currentLine, 1) <> "#" Then
+                ' Lines starting with # are comments, and blank lines are skipped.
+                If currentLine <> "" And Strings.Left(currentLine, 1) <> "#" Then
                     ReDim Preserve RadCalValues(PayloadIndex)
                     Payload = Split(currentLine, ",")
                     ' Only the first comma-separated column is read, and Val gives 0 for text that

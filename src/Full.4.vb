@@ -201,7 +201,7 @@ Partial Public Class Full
             MaxUV = 0
             For i = 0 To pixels.Length - 1
                 If wavelengths(i) > 360 And wavelengths(i) < 380 Then
-                    If pixels(i) > MaxUV Then
+                    If pixels(i) - Dark(i) > MaxUV Then
                         MaxUV = pixels(i) - Dark(i)
                     End If
                 End If

@@ -238,14 +238,15 @@ Partial Public Class Full
             End If
 
 
-            ' If the Graph branch above also ran, the shrink repeats. The graph then loses 160 px
-            ' in total and the tank moves 130 px.
+            ' If the Graph branch above already ran, the graph is not shrunk a second time.
             If ElevatedUser = True And FullRangeMode = True Then
                 TrimMax = 1000
                 BoxCar = 0
                 ScatterGraph1.Visible = True
-                ScatterGraph1.Height = ScatterGraph1.Height - 80
-                Tank1.Top = Tank1.Top + 65
+                If Graph = False Then
+                    ScatterGraph1.Height = ScatterGraph1.Height - 80
+                    Tank1.Top = Tank1.Top + 65
+                End If
                 Tank1.Visible = True
                 Graph = True
                 PictureBoxGraphBlue.Visible = True

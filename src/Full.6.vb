@@ -1199,8 +1199,8 @@ Partial Public Class Full
                                 If Not BackgroundWorker2.IsBusy Then
                                     BackgroundWorker2.RunWorkerAsync()
                                 End If
-                                Beeped = True
                             End If
+                            Beeped = True
 
                         End If
                         ' Clearing the other flag lets a later Refer beep again after a Pass.

@@ -641,16 +641,16 @@ Partial Public Class Full
                 Tank1.Value = NatDiamCount
                 Tank1.FillColor = Color.SpringGreen
                 Tank1.Refresh()
-                ' When Sound is on, Beeped stays True for the whole pass run, so DetectCount and
-                ' the sound advance once per run.
+                ' Beeped stays True for the whole pass run, so DetectCount and the sound advance
+                ' once per run.
                 If Beeped = False Then
                     DetectCount = DetectCount + 1
                     If Sound = True Then
                         ' RunWorkerAsync throws InvalidOperationException while the worker is
                         ' busy, so a sound already playing is not restarted.
                         If BackgroundWorker2.IsBusy <> True Then BackgroundWorker2.RunWorkerAsync()
-                        Beeped = True
                     End If
+                    Beeped = True
                 End If
                 BeepedRefer = False
             End If

@@ -65,8 +65,8 @@ Public Class SelectSpectrometer
         ' Text is the zero-width first column holding the wrapper index, converted back to the
         ' number passed to InitializeSpectrometer.
         Dim Number As Integer = ListView1.SelectedItems.Item(0).Text
-        Me.Cursor = Cursors.Default
         Full.InitializeSpectrometer(Number)
+        Me.Cursor = Cursors.Default
         Me.Close()
 
     End Sub
