@@ -31,7 +31,7 @@ Partial Class Full
     Friend WithEvents Panel2 As System.Windows.Forms.Panel
     Friend WithEvents LabelInstruction As System.Windows.Forms.Label
     Friend WithEvents Label8 As System.Windows.Forms.Label
-    Friend WithEvents LabelSacnning As System.Windows.Forms.Label
+    Friend WithEvents LabelScanning As System.Windows.Forms.Label
     Friend WithEvents Tank1 As NationalInstruments.UI.WindowsForms.Tank
     Friend WithEvents SerialPort1 As System.IO.Ports.SerialPort
     Friend WithEvents RawData As NationalInstruments.UI.ScatterPlot

@@ -252,40 +252,40 @@ Partial Public Class Full
 
     'Animate starting scan
     Dim TimeOutic As Integer
-    LabelSacnning.Visible = True
+    LabelScanning.Visible = True
     TimeOutic = 20
-    LabelSacnning.Text = "     S"
-    LabelSacnning.Refresh()
+    LabelScanning.Text = "     S"
+    LabelScanning.Refresh()
     Thread.Sleep(TimeOutic)
-    LabelSacnning.Text = "     Sc"
-    LabelSacnning.Refresh()
+    LabelScanning.Text = "     Sc"
+    LabelScanning.Refresh()
     Thread.Sleep(TimeOutic)
-    LabelSacnning.Text = "     Sca"
-    LabelSacnning.Refresh()
+    LabelScanning.Text = "     Sca"
+    LabelScanning.Refresh()
     Thread.Sleep(TimeOutic)
-    LabelSacnning.Text = "     Scan"
-    LabelSacnning.Refresh()
+    LabelScanning.Text = "     Scan"
+    LabelScanning.Refresh()
     Thread.Sleep(TimeOutic)
-    LabelSacnning.Text = "     Scann"
-    LabelSacnning.Refresh()
+    LabelScanning.Text = "     Scann"
+    LabelScanning.Refresh()
     Thread.Sleep(TimeOutic)
-    LabelSacnning.Text = "     Scanni"
-    LabelSacnning.Refresh()
+    LabelScanning.Text = "     Scanni"
+    LabelScanning.Refresh()
     Thread.Sleep(TimeOutic)
-    LabelSacnning.Text = "     Scannin"
-    LabelSacnning.Refresh()
+    LabelScanning.Text = "     Scannin"
+    LabelScanning.Refresh()
     Thread.Sleep(TimeOutic)
-    LabelSacnning.Text = "     Scanning"
-    LabelSacnning.Refresh()
+    LabelScanning.Text = "     Scanning"
+    LabelScanning.Refresh()
     Thread.Sleep(TimeOutic)
-    LabelSacnning.Text = "     Scanning."
-    LabelSacnning.Refresh()
+    LabelScanning.Text = "     Scanning."
+    LabelScanning.Refresh()
     Thread.Sleep(TimeOutic)
-    LabelSacnning.Text = "     Scanning.."
-    LabelSacnning.Refresh()
+    LabelScanning.Text = "     Scanning.."
+    LabelScanning.Refresh()
     Thread.Sleep(TimeOutic)
-    LabelSacnning.Text = "     Scanning..."
-    LabelSacnning.Refresh()
+    LabelScanning.Text = "     Scanning..."
+    LabelScanning.Refresh()
 
     Tank1.Value = 0
     Tank1.Visible = True

@@ -66,7 +66,7 @@ Partial Class Full
         Me.Switch1 = New NationalInstruments.UI.WindowsForms.Switch()
         Me.Slide1 = New NationalInstruments.UI.WindowsForms.Slide()
         Me.LabelInstruction = New System.Windows.Forms.Label()
-        Me.LabelSacnning = New System.Windows.Forms.Label()
+        Me.LabelScanning = New System.Windows.Forms.Label()
         Me.PanelInst = New System.Windows.Forms.Panel()
         Me.Button6 = New System.Windows.Forms.Button()
         Me.Label4 = New System.Windows.Forms.Label()
@@ -588,7 +588,7 @@ Partial Class Full
         Me.Panel3.Controls.Add(Me.Tank1)
         Me.Panel3.Controls.Add(Me.Panel2)
         Me.Panel3.Controls.Add(Me.Panel1)
-        Me.Panel3.Controls.Add(Me.LabelSacnning)
+        Me.Panel3.Controls.Add(Me.LabelScanning)
         Me.Panel3.Controls.Add(Me.ScatterGraph1)
         Me.Panel3.Location = New System.Drawing.Point(3, 3)
         Me.Panel3.Name = "Panel3"
@@ -844,19 +844,19 @@ Partial Class Full
         Me.LabelInstruction.TabIndex = 86
         Me.LabelInstruction.Text = "Starting up..." & Global.Microsoft.VisualBasic.ChrW(13) & Global.Microsoft.VisualBasic.ChrW(10) & "Please wear UV-safety goggles"
         '
-        'LabelSacnning
+        'LabelScanning
         '
-        Me.LabelSacnning.AutoSize = True
-        Me.LabelSacnning.BackColor = System.Drawing.Color.Transparent
-        Me.LabelSacnning.Font = New System.Drawing.Font("Segoe UI", 72.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.LabelSacnning.ForeColor = System.Drawing.Color.RoyalBlue
-        Me.LabelSacnning.Location = New System.Drawing.Point(110, 178)
-        Me.LabelSacnning.Name = "LabelSacnning"
-        Me.LabelSacnning.Size = New System.Drawing.Size(675, 128)
-        Me.LabelSacnning.TabIndex = 95
-        Me.LabelSacnning.Text = "     Scanning..."
-        Me.LabelSacnning.TextAlign = System.Drawing.ContentAlignment.TopCenter
-        Me.LabelSacnning.Visible = False
+        Me.LabelScanning.AutoSize = True
+        Me.LabelScanning.BackColor = System.Drawing.Color.Transparent
+        Me.LabelScanning.Font = New System.Drawing.Font("Segoe UI", 72.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.LabelScanning.ForeColor = System.Drawing.Color.RoyalBlue
+        Me.LabelScanning.Location = New System.Drawing.Point(110, 178)
+        Me.LabelScanning.Name = "LabelScanning"
+        Me.LabelScanning.Size = New System.Drawing.Size(675, 128)
+        Me.LabelScanning.TabIndex = 95
+        Me.LabelScanning.Text = "     Scanning..."
+        Me.LabelScanning.TextAlign = System.Drawing.ContentAlignment.TopCenter
+        Me.LabelScanning.Visible = False
         '
         'PanelInst
         '

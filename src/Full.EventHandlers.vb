@@ -48,7 +48,7 @@ Partial Public Class Full
 
         PictureBoxPause.Visible = True
         PictureBoxPlay.Visible = False
-        LabelSacnning.Visible = True
+        LabelScanning.Visible = True
         Refresh()
 
         WasteMode = False
@@ -275,7 +275,7 @@ Partial Public Class Full
         LabelInstruction.Visible = True
         PictureBoxPause.Visible = False
         PictureBoxPlay.Visible = True
-        LabelSacnning.Visible = False
+        LabelScanning.Visible = False
         WasteMode = True
 
         ' When a library exists, the graph is narrowed to make room for the reference panels. Play
@@ -450,7 +450,7 @@ Partial Public Class Full
         PictureBox6.Visible = False
         PictureBoxSave.Visible = False
         Tank1.Visible = True
-        LabelSacnning.Visible = True
+        LabelScanning.Visible = True
         LabelInstruction.Text = "Point the probe tip on colorless to near colorless (colors D-N) diamond. " & ProdName & " reports 'PASS' when it detects a natural diamond." & vbCrLf & "Note! Do not use this operating mode for testing fancy colored diamonds or colored gems."
     End Sub
 

@@ -613,18 +613,18 @@ Partial Public Class Full
         ' Conclusion is overwritten, no sound plays, and the normal display is skipped.
         If Polluted = True Then
             Conclusion = 4    ' tell - {POLLUTED LIGHT}
-            LabelSacnning.Text = "      Polluted light!"
+            LabelScanning.Text = "      Polluted light!"
             ' The label ends up showing the four slope pairs recorded above, not the preceding
             ' text.
-            LabelSacnning.Text = PollutionString
-            LabelSacnning.ForeColor = Color.Orange
+            LabelScanning.Text = PollutionString
+            LabelScanning.ForeColor = Color.Orange
             Tank1.FillColor = Color.Red
             Tank1.Value = RequiredidCount
             Tank1.Refresh()
         ElseIf Saturated = True Then
             Conclusion = 3
-            LabelSacnning.Text = "Too much light!"
-            LabelSacnning.ForeColor = Color.Orange                '   {SATURATED}
+            LabelScanning.Text = "Too much light!"
+            LabelScanning.ForeColor = Color.Orange                '   {SATURATED}
             Tank1.FillColor = Color.Orange
             ' The tank is filled to RequiredidCount, the same level a completed pass reaches.
             Tank1.Value = RequiredidCount
@@ -634,9 +634,9 @@ Partial Public Class Full
             BeepedRefer = False
         Else
             If Conclusion = 1 Then
-                LabelSacnning.ForeColor = Color.SpringGreen
-                LabelSacnning.Text = "          Pass"
-                LabelSacnning.Refresh()
+                LabelScanning.ForeColor = Color.SpringGreen
+                LabelScanning.Text = "          Pass"
+                LabelScanning.Refresh()
 
                 Tank1.Value = NatDiamCount
                 Tank1.FillColor = Color.SpringGreen
@@ -658,8 +658,8 @@ Partial Public Class Full
             ' Conclusion 1 and 2 cannot both hold here, because the hit and miss paths above set
             ' only one.
             If Conclusion = 2 Then
-                LabelSacnning.Text = "         Refer"
-                LabelSacnning.ForeColor = Color.Red
+                LabelScanning.Text = "         Refer"
+                LabelScanning.ForeColor = Color.Red
                 Tank1.FillColor = Color.Red
                 Tank1.Value = NotNatDiamCount
                 Tank1.Refresh()
@@ -683,9 +683,9 @@ Partial Public Class Full
             ' Scanning shows only when neither count advanced this cycle. Pass is True on a hit or
             ' on a UV miss.
             If Conclusion = 0 And Pass = False Then
-                LabelSacnning.ForeColor = Color.RoyalBlue
-                LabelSacnning.Text = "     Scanning..."
-                LabelSacnning.Refresh()
+                LabelScanning.ForeColor = Color.RoyalBlue
+                LabelScanning.Text = "     Scanning..."
+                LabelScanning.Refresh()
                 Tank1.FillColor = Color.RoyalBlue
                 Tank1.Value = 0
                 Tank1.Refresh()

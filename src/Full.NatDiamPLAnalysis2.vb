@@ -1153,10 +1153,10 @@ Partial Public Class Full
 
             If Polluted Then
                 Conclusion = 4
-                LabelSacnning.Text = "      Polluted light!"
+                LabelScanning.Text = "      Polluted light!"
 
-                LabelSacnning.Text = PollutionString
-                LabelSacnning.ForeColor = Color.Orange
+                LabelScanning.Text = PollutionString
+                LabelScanning.ForeColor = Color.Orange
 
                 Tank1.FillColor = Color.Red
                 ' Pollution fills the gauge to RequiredidCount, like saturation, but in red.
@@ -1168,9 +1168,9 @@ Partial Public Class Full
                 ' Refer beeps again.
                 If Saturated Then
                     Conclusion = 3
-                    LabelSacnning.Text = "Too much light!"
+                    LabelScanning.Text = "Too much light!"
 
-                    LabelSacnning.ForeColor = Color.Orange
+                    LabelScanning.ForeColor = Color.Orange
 
                     Tank1.FillColor = Color.Orange
                     Tank1.Value = RequiredidCount
@@ -1180,9 +1180,9 @@ Partial Public Class Full
                     BeepedRefer = False
                 Else
                     If Conclusion = 1 Then
-                        LabelSacnning.ForeColor = Color.SpringGreen
-                        LabelSacnning.Text = "          Pass"
-                        LabelSacnning.Refresh()
+                        LabelScanning.ForeColor = Color.SpringGreen
+                        LabelScanning.Text = "          Pass"
+                        LabelScanning.Refresh()
                         ' The gauge shows the length of the passing run, which can go past
                         ' RequiredidCount while passes continue.
                         Tank1.Value = NatDiamCount
@@ -1207,9 +1207,9 @@ Partial Public Class Full
                         BeepedRefer = False
                     End If
                     If Conclusion = 2 Then
-                        LabelSacnning.Text = "         Refer"
+                        LabelScanning.Text = "         Refer"
 
-                        LabelSacnning.ForeColor = Color.Red
+                        LabelScanning.ForeColor = Color.Red
 
                         Tank1.FillColor = Color.Red
                         ' The gauge shows the failing-run length that reached the Refer threshold.
@@ -1236,9 +1236,9 @@ Partial Public Class Full
                     ' count towards Refer. A growing red count stays on screen.
                     If Conclusion = 0 And Not NatDiamFound Then
 
-                        LabelSacnning.ForeColor = Color.RoyalBlue
-                        LabelSacnning.Text = "     Scanning..."
-                        LabelSacnning.Refresh()
+                        LabelScanning.ForeColor = Color.RoyalBlue
+                        LabelScanning.Text = "     Scanning..."
+                        LabelScanning.Refresh()
                         Tank1.FillColor = Color.RoyalBlue
                         Tank1.Value = 0
                         Tank1.Refresh()

@@ -490,7 +490,7 @@ Partial Public Class Full
             PanelStart.Visible = False
             PanelStart2.Visible = False
             PanelInst.Visible = False
-            LabelSacnning.Visible = True
+            LabelScanning.Visible = True
             LabelDebug.Visible = False
             LabelInstruction.Text = "Point the probe tip on colorless to near colorless (colors D-N) diamond. " & ProdName & " reports 'PASS' when it detects a natural diamond." & vbCrLf & "Note! Do not use this operating mode for testing fancy colored diamonds or colored gems."
             LabelInstruction.Visible = True

@@ -86,9 +86,9 @@ Public Class Setting
             ' Each Refresh forces a repaint now, because the UI thread then blocks in Sleep and
             ' MsgBox and "Closing..." would otherwise never be drawn.
             Full.Tank1.Refresh()
-            Full.LabelSacnning.ForeColor = Color.RoyalBlue
-            Full.LabelSacnning.Text = "      Closing..."
-            Full.LabelSacnning.Refresh()
+            Full.LabelScanning.ForeColor = Color.RoyalBlue
+            Full.LabelScanning.Text = "      Closing..."
+            Full.LabelScanning.Refresh()
             If ArduinoEnabled = True Then
                 If Full.SerialPort1.IsOpen Then
                     Full.SerialPort1.Close()

@@ -23,10 +23,10 @@ Public Class DetectionTests
                        DebugData = True
                        Analyse(main, AddressOf Diamond, 0, 4)
                        Assert.Equal(0, Conclusion)
-                       Assert.NotEqual("Pass", main.LabelSacnning.Text.Trim())
+                       Assert.NotEqual("Pass", main.LabelScanning.Text.Trim())
                        Analyse(main, AddressOf Diamond, 0, 1)
                        Assert.Equal(1, Conclusion)
-                       Assert.Equal("Pass", main.LabelSacnning.Text.Trim())
+                       Assert.Equal("Pass", main.LabelScanning.Text.Trim())
                        Assert.Contains("Result: N3: 111111111", main.LabelDebug.Text)
                        ' The slopes are read on the 1 nm grid, however densely the spectrum is sampled.
                        Analyse(main, AddressOf Diamond, 0, 1, 0.5)
@@ -46,7 +46,7 @@ Public Class DetectionTests
                        Assert.Equal(0, Conclusion)
                        Analyse(main, Function(wl) Broad(wl, 0), 20000, 1)
                        Assert.Equal(2, Conclusion)
-                       Assert.Equal("Refer", main.LabelSacnning.Text.Trim())
+                       Assert.Equal("Refer", main.LabelScanning.Text.Trim())
                    End Sub)
     End Sub
 
@@ -56,7 +56,7 @@ Public Class DetectionTests
                        Dim main As Full = NewMain()
                        Analyse(main, Function(wl) Broad(wl, 0), 5000, 6)
                        Assert.Equal(0, Conclusion)
-                       Assert.Equal("Scanning...", main.LabelSacnning.Text.Trim())
+                       Assert.Equal("Scanning...", main.LabelScanning.Text.Trim())
                        Assert.Equal(0.0, main.Tank1.Value)
                    End Sub)
     End Sub

@@ -34,7 +34,7 @@ Public Class ScanTests
                        Dim main As Full = StartWithDiamond()
                        main.Button6.PerformClick()
                        main.Button6.PerformClick()
-                       Assert.True(WaitFor(Function() main.LabelSacnning.Text.Trim() = "Pass", 30))
+                       Assert.True(WaitFor(Function() main.LabelScanning.Text.Trim() = "Pass", 30))
                        Assert.Equal(1, Conclusion)
                        Assert.Equal(Color.SpringGreen, main.Tank1.FillColor)
                    End Sub)
