@@ -7,19 +7,19 @@ Imports System.Timers
 Partial Public Class Full
     Inherits System.Windows.Forms.Form
 
-    'For Natural Diameter sensing
+    'For natural diamond sensing
     Public Sub DoNatDiamPLAnalysis(Optional ByVal Saturated As Boolean = False)
-        Dim DiameterInPL, derivativeAt, DiameterInPL2, derivativeAt2 As Double
+        Dim Wavelength1, derivativeAt, Wavelength2, derivativeAt2 As Double
         Dim StartPL, EndPL As Integer
         Dim Slope1, Slope2 As Double
         Dim PLPosition1, PLPosition2 As Double
         Dim CrestAnalysisResult As String
         Dim EqualityCheck As Boolean
-        Dim Pass As Boolean
-        Dim NullRegion As Boolean
-        Dim Even2nd As Boolean
-        Dim CTANatDiam, PeakA As Boolean
-        Dim SideSegmentPass, Even4th As Boolean
+        Dim NatDiamFound As Boolean
+        Dim DiamondPattern1 As Boolean
+        Dim DiamondPattern2 As Boolean
+        Dim DP2Conclusion, PeakA As Boolean
+        Dim DblMet, SiVMet As Boolean
         Dim DblResult, SiVResult As String
 
         ' No analysis runs while ScatterGraph1 is visible. Counts, Conclusion and labels keep
@@ -45,204 +45,204 @@ Partial Public Class Full
         ' drawn on plot 1.
         PLDerivatives = CType(ScatterGraph1.Plots(0), XYPlot).GetYData
 
-        ' Rounding the bounds makes NatDimX a grid with a step of 1. For example, X from 339.6 to
+        ' Rounding the bounds makes GridX a grid with a step of 1. For example, X from 339.6 to
         ' 1020.3 gives 340..1020, which is 681 points, with StartPL 340.
-        Dim MinXSaturated As Integer = Round(PLX(spectralMath.findSmallestElement(PLX)))
-        Dim MaxXSaturated As Integer = Round(PLX(spectralMath.findLargestElement(PLX)))
+        Dim MinWavelength As Integer = Round(PLX(spectralMath.findSmallestElement(PLX)))
+        Dim MaxWavelength As Integer = Round(PLX(spectralMath.findLargestElement(PLX)))
 
-        Dim MaxYSaturated As Integer = Round(PLY(spectralMath.findLargestElement(PLY)))
+        Dim MaxIntensity As Integer = Round(PLY(spectralMath.findLargestElement(PLY)))
 
         ' The upper bound is Max - Min, so the array holds Max - Min + 1 values, which covers both
         ' ends.
-        Dim NatDimX(MaxXSaturated - MinXSaturated) As Double
-        For i As Integer = 0 To (MaxXSaturated - MinXSaturated)
-            NatDimX(i) = MinXSaturated + i
+        Dim GridX(MaxWavelength - MinWavelength) As Double
+        For i As Integer = 0 To (MaxWavelength - MinWavelength)
+            GridX(i) = MinWavelength + i
         Next
 
-        Dim NatDimY(MaxXSaturated - MinXSaturated) As Double
-        NatDimY = spectralMath.cubicSpline(PLX, PLY, NatDimX)
+        Dim GridY(MaxWavelength - MinWavelength) As Double
+        GridY = spectralMath.cubicSpline(PLX, PLY, GridX)
         ' The slopes and intensities below are read at nanometre offsets, so both come from the
         ' 1 nm grid.
-        PLY = NatDimY
-        PLDerivatives = spectralMath.derivative(NatDimX, NatDimY, 1)
-        ScatterGraph1.Plots(1).PlotXY(NatDimX, PLDerivatives)
+        PLY = GridY
+        PLDerivatives = spectralMath.derivative(GridX, GridY, 1)
+        ScatterGraph1.Plots(1).PlotXY(GridX, PLDerivatives)
 
-        NullRegion = True
+        DiamondPattern1 = True
 
-        StartPL = NatDimX(0)
+        StartPL = GridX(0)
         CrestAnalysisResult = ""
         PollutionString = ""
 
-        DiameterInPL = 431
+        Wavelength1 = 431
         ' The index is the wavelength minus StartPL: with StartPL 340, wavelength 431 reads
         ' PLDerivatives(91). Every wavelength used below, up to 660, needs that offset inside
         ' PLDerivatives and PLY, or the read throws IndexOutOfRangeException.
-        derivativeAt = DiameterInPL - StartPL
+        derivativeAt = Wavelength1 - StartPL
         Slope1 = PLDerivatives(derivativeAt)
-        DiameterInPL2 = 434
-        derivativeAt2 = DiameterInPL2 - StartPL
+        Wavelength2 = 434
+        derivativeAt2 = Wavelength2 - StartPL
         Slope2 = PLDerivatives(derivativeAt2)
         ' These four slope pairs (431/434, 434/435, 435/436, 436/437) are only recorded for the
-        ' polluted-light label, one line each. They do not change NullRegion.
+        ' polluted-light label, one line each. They do not change DiamondPattern1.
         PollutionString = PollutionString & Slope1 & " " & Slope2 & vbNewLine
 
-        DiameterInPL = 434
-        derivativeAt = DiameterInPL - StartPL
+        Wavelength1 = 434
+        derivativeAt = Wavelength1 - StartPL
         Slope1 = PLDerivatives(derivativeAt)
-        DiameterInPL2 = 435
-        derivativeAt2 = DiameterInPL2 - StartPL
+        Wavelength2 = 435
+        derivativeAt2 = Wavelength2 - StartPL
         Slope2 = PLDerivatives(derivativeAt2)
         PollutionString = PollutionString & Slope1 & " " & Slope2 & vbNewLine
 
-        DiameterInPL = 435
-        derivativeAt = DiameterInPL - StartPL
+        Wavelength1 = 435
+        derivativeAt = Wavelength1 - StartPL
         Slope1 = PLDerivatives(derivativeAt)
-        DiameterInPL2 = 436
-        derivativeAt2 = DiameterInPL2 - StartPL
+        Wavelength2 = 436
+        derivativeAt2 = Wavelength2 - StartPL
         Slope2 = PLDerivatives(derivativeAt2)
         PollutionString = PollutionString & Slope1 & " " & Slope2 & vbNewLine
 
-        DiameterInPL = 436
-        derivativeAt = DiameterInPL - StartPL
+        Wavelength1 = 436
+        derivativeAt = Wavelength1 - StartPL
         Slope1 = PLDerivatives(derivativeAt)
-        DiameterInPL2 = 437
-        derivativeAt2 = DiameterInPL2 - StartPL
+        Wavelength2 = 437
+        derivativeAt2 = Wavelength2 - StartPL
         Slope2 = PLDerivatives(derivativeAt2)
         PollutionString = PollutionString & Slope1 & " " & Slope2 & vbNewLine
 
         Polluted = False
 
-        ' An N3 check adds "0" and clears NullRegion when the Kulmakerroin sign matches the
-        ' expected direction. NullRegion survives only if all nine checks give "1" ("N3:
+        ' An N3 check adds "0" and clears DiamondPattern1 when the Kulmakerroin sign matches the
+        ' expected direction. DiamondPattern1 survives only if all nine checks give "1" ("N3:
         ' 111111111"). Any single match makes the spectrum a miss.
         CrestAnalysisResult = "N3: "
-        DiameterInPL = 412
-        derivativeAt = DiameterInPL - StartPL
+        Wavelength1 = 412
+        derivativeAt = Wavelength1 - StartPL
         Slope1 = PLDerivatives(derivativeAt)
-        DiameterInPL2 = 415
-        derivativeAt2 = DiameterInPL2 - StartPL
+        Wavelength2 = 415
+        derivativeAt2 = Wavelength2 - StartPL
         Slope2 = PLDerivatives(derivativeAt2)
         ' The expected signs alternate positive and negative across the pairs from 412 to 461.
         EqualityCheck = (Kulmakerroin(derivativeAt, Slope1, derivativeAt2, Slope2) > 0)
         If EqualityCheck = True Then
-            NullRegion = False
+            DiamondPattern1 = False
             CrestAnalysisResult = CrestAnalysisResult & "0"
         Else
             CrestAnalysisResult = CrestAnalysisResult & "1"
         End If
 
-        DiameterInPL = 416
-        derivativeAt = DiameterInPL - StartPL
+        Wavelength1 = 416
+        derivativeAt = Wavelength1 - StartPL
         Slope1 = PLDerivatives(derivativeAt)
-        DiameterInPL2 = 422
-        derivativeAt2 = DiameterInPL2 - StartPL
+        Wavelength2 = 422
+        derivativeAt2 = Wavelength2 - StartPL
         Slope2 = PLDerivatives(derivativeAt2)
         EqualityCheck = (Kulmakerroin(derivativeAt, Slope1, derivativeAt2, Slope2) < 0)
         If EqualityCheck = True Then
-            NullRegion = False
+            DiamondPattern1 = False
             CrestAnalysisResult = CrestAnalysisResult & "0"
         Else
             CrestAnalysisResult = CrestAnalysisResult & "1"
         End If
 
-        DiameterInPL = 424
-        derivativeAt = DiameterInPL - StartPL
+        Wavelength1 = 424
+        derivativeAt = Wavelength1 - StartPL
         Slope1 = PLDerivatives(derivativeAt)
-        DiameterInPL2 = 428
-        derivativeAt2 = DiameterInPL2 - StartPL
+        Wavelength2 = 428
+        derivativeAt2 = Wavelength2 - StartPL
         Slope2 = PLDerivatives(derivativeAt2)
         EqualityCheck = (Kulmakerroin(derivativeAt, Slope1, derivativeAt2, Slope2) > 0)
         If EqualityCheck = True Then
-            NullRegion = False
+            DiamondPattern1 = False
             CrestAnalysisResult = CrestAnalysisResult & "0"
         Else
             CrestAnalysisResult = CrestAnalysisResult & "1"
         End If
 
-        DiameterInPL = 429
-        derivativeAt = DiameterInPL - StartPL
+        Wavelength1 = 429
+        derivativeAt = Wavelength1 - StartPL
         Slope1 = PLDerivatives(derivativeAt)
-        DiameterInPL2 = 434
-        derivativeAt2 = DiameterInPL2 - StartPL
+        Wavelength2 = 434
+        derivativeAt2 = Wavelength2 - StartPL
         Slope2 = PLDerivatives(derivativeAt2)
         EqualityCheck = (Kulmakerroin(derivativeAt, Slope1, derivativeAt2, Slope2) < 0)
         If EqualityCheck = True Then
-            NullRegion = False
+            DiamondPattern1 = False
             CrestAnalysisResult = CrestAnalysisResult & "0"
         Else
             CrestAnalysisResult = CrestAnalysisResult & "1"
         End If
 
-        DiameterInPL = 435
-        derivativeAt = DiameterInPL - StartPL
+        Wavelength1 = 435
+        derivativeAt = Wavelength1 - StartPL
         Slope1 = PLDerivatives(derivativeAt)
-        DiameterInPL2 = 438
-        derivativeAt2 = DiameterInPL2 - StartPL
+        Wavelength2 = 438
+        derivativeAt2 = Wavelength2 - StartPL
         Slope2 = PLDerivatives(derivativeAt2)
         EqualityCheck = (Kulmakerroin(derivativeAt, Slope1, derivativeAt2, Slope2) > 0)
         If EqualityCheck = True Then
-            NullRegion = False
+            DiamondPattern1 = False
             CrestAnalysisResult = CrestAnalysisResult & "0"
         Else
             CrestAnalysisResult = CrestAnalysisResult & "1"
         End If
 
-        DiameterInPL = 441
-        derivativeAt = DiameterInPL - StartPL
+        Wavelength1 = 441
+        derivativeAt = Wavelength1 - StartPL
         Slope1 = PLDerivatives(derivativeAt)
-        DiameterInPL2 = 447
-        derivativeAt2 = DiameterInPL2 - StartPL
+        Wavelength2 = 447
+        derivativeAt2 = Wavelength2 - StartPL
         Slope2 = PLDerivatives(derivativeAt2)
         EqualityCheck = (Kulmakerroin(derivativeAt, Slope1, derivativeAt2, Slope2) < 0)
         If EqualityCheck = True Then
-            NullRegion = False
+            DiamondPattern1 = False
             CrestAnalysisResult = CrestAnalysisResult & "0"
         Else
             CrestAnalysisResult = CrestAnalysisResult & "1"
         End If
 
-        DiameterInPL = 448
-        derivativeAt = DiameterInPL - StartPL
+        Wavelength1 = 448
+        derivativeAt = Wavelength1 - StartPL
         Slope1 = PLDerivatives(derivativeAt)
-        DiameterInPL2 = 452
-        derivativeAt2 = DiameterInPL2 - StartPL
+        Wavelength2 = 452
+        derivativeAt2 = Wavelength2 - StartPL
         Slope2 = PLDerivatives(derivativeAt2)
         EqualityCheck = (Kulmakerroin(derivativeAt, Slope1, derivativeAt2, Slope2) > 0)
         If EqualityCheck = True Then
-            NullRegion = False
+            DiamondPattern1 = False
             CrestAnalysisResult = CrestAnalysisResult & "0"
         Else
             CrestAnalysisResult = CrestAnalysisResult & "1"
         End If
 
-        DiameterInPL = 454
-        derivativeAt = DiameterInPL - StartPL
+        Wavelength1 = 454
+        derivativeAt = Wavelength1 - StartPL
         Slope1 = PLDerivatives(derivativeAt)
-        DiameterInPL2 = 461
-        derivativeAt2 = DiameterInPL2 - StartPL
+        Wavelength2 = 461
+        derivativeAt2 = Wavelength2 - StartPL
         Slope2 = PLDerivatives(derivativeAt2)
         EqualityCheck = (Kulmakerroin(derivativeAt, Slope1, derivativeAt2, Slope2) < 0)
         If EqualityCheck = True Then
-            NullRegion = False
+            DiamondPattern1 = False
             CrestAnalysisResult = CrestAnalysisResult & "0"
         Else
             CrestAnalysisResult = CrestAnalysisResult & "1"
         End If
 
         PeakA = False
-        DiameterInPL = 490
-        derivativeAt = DiameterInPL - StartPL
+        Wavelength1 = 490
+        derivativeAt = Wavelength1 - StartPL
         Slope1 = PLDerivatives(derivativeAt)
-        DiameterInPL2 = 500
-        derivativeAt2 = DiameterInPL2 - StartPL
+        Wavelength2 = 500
+        derivativeAt2 = Wavelength2 - StartPL
         Slope2 = PLDerivatives(derivativeAt2)
         EqualityCheck = (Kulmakerroin(derivativeAt, Slope1, derivativeAt2, Slope2) > 0)
         If EqualityCheck = True Then
-            DiameterInPL = 500
-            derivativeAt = DiameterInPL - StartPL
+            Wavelength1 = 500
+            derivativeAt = Wavelength1 - StartPL
             Slope1 = PLDerivatives(derivativeAt)
-            DiameterInPL2 = 520
-            derivativeAt2 = DiameterInPL2 - StartPL
+            Wavelength2 = 520
+            derivativeAt2 = Wavelength2 - StartPL
             Slope2 = PLDerivatives(derivativeAt2)
             EqualityCheck = (Kulmakerroin(derivativeAt, Slope1, derivativeAt2, Slope2) < 0)
             If EqualityCheck = True Then
@@ -250,16 +250,16 @@ Partial Public Class Full
             End If
         End If
 
-        DiameterInPL = 453
+        Wavelength1 = 453
         ' Checked after the PeakA test, this pair adds the ninth and last N3 digit.
-        derivativeAt = DiameterInPL - StartPL
+        derivativeAt = Wavelength1 - StartPL
         Slope1 = PLDerivatives(derivativeAt)
-        DiameterInPL2 = 459
-        derivativeAt2 = DiameterInPL2 - StartPL
+        Wavelength2 = 459
+        derivativeAt2 = Wavelength2 - StartPL
         Slope2 = PLDerivatives(derivativeAt2)
         EqualityCheck = (Kulmakerroin(derivativeAt, Slope1, derivativeAt2, Slope2) < 0)
         If EqualityCheck = True Then
-            NullRegion = False
+            DiamondPattern1 = False
             CrestAnalysisResult = CrestAnalysisResult & "0"
         Else
             CrestAnalysisResult = CrestAnalysisResult & "1"
@@ -268,224 +268,224 @@ Partial Public Class Full
         'Giving up condition if there is detected point inside natural diameter peak saturated based protrusion also outside work range
         If MaxSignalAtWorkingRange < MinSignal Then
             ' This runs after N3, so a weak peak is a miss even when every N3 digit is "1".
-            NullRegion = False
+            DiamondPattern1 = False
         End If
 
-        ' This is entered only when NullRegion is already False. Its digits only extend
+        ' This is entered only when DiamondPattern1 is already False. Its digits only extend
         ' CrestAnalysisResult for the debug label. Here "1" means the expected direction held, the
         ' reverse of the N3 convention.
-        If NullRegion = False Then
-            Even2nd = True
+        If DiamondPattern1 = False Then
+            DiamondPattern2 = True
             CrestAnalysisResult = CrestAnalysisResult & " H3: "
 
-            DiameterInPL = 470
-            derivativeAt = DiameterInPL - StartPL
-            DiameterInPL2 = 480
-            derivativeAt2 = DiameterInPL2 - StartPL
+            Wavelength1 = 470
+            derivativeAt = Wavelength1 - StartPL
+            Wavelength2 = 480
+            derivativeAt2 = Wavelength2 - StartPL
             ' These compare raw intensities, not slopes: 470–520 must rise in 10 nm steps, and
             ' 550–660 must fall.
             EqualityCheck = (PLY(derivativeAt) < PLY(derivativeAt2))
             If EqualityCheck Then
                 CrestAnalysisResult = CrestAnalysisResult & "1"
             Else
-                Even2nd = False
+                DiamondPattern2 = False
                 CrestAnalysisResult = CrestAnalysisResult & "0"
-                NullRegion = False
+                DiamondPattern1 = False
             End If
-            DiameterInPL = 480
-            derivativeAt = DiameterInPL - StartPL
-            DiameterInPL2 = 490
-            derivativeAt2 = DiameterInPL2 - StartPL
+            Wavelength1 = 480
+            derivativeAt = Wavelength1 - StartPL
+            Wavelength2 = 490
+            derivativeAt2 = Wavelength2 - StartPL
             EqualityCheck = (PLY(derivativeAt) < PLY(derivativeAt2))
             If EqualityCheck Then
                 CrestAnalysisResult = CrestAnalysisResult & "1"
             Else
-                Even2nd = False
+                DiamondPattern2 = False
                 CrestAnalysisResult = CrestAnalysisResult & "0"
-                NullRegion = False
+                DiamondPattern1 = False
             End If
-            DiameterInPL = 490
-            derivativeAt = DiameterInPL - StartPL
-            DiameterInPL2 = 500
-            derivativeAt2 = DiameterInPL2 - StartPL
+            Wavelength1 = 490
+            derivativeAt = Wavelength1 - StartPL
+            Wavelength2 = 500
+            derivativeAt2 = Wavelength2 - StartPL
             EqualityCheck = (PLY(derivativeAt) < PLY(derivativeAt2))
             If EqualityCheck Then
                 CrestAnalysisResult = CrestAnalysisResult & "1"
             Else
-                Even2nd = False
+                DiamondPattern2 = False
                 CrestAnalysisResult = CrestAnalysisResult & "0"
-                NullRegion = False
+                DiamondPattern1 = False
             End If
-            DiameterInPL = 500
-            derivativeAt = DiameterInPL - StartPL
-            DiameterInPL2 = 510
-            derivativeAt2 = DiameterInPL2 - StartPL
+            Wavelength1 = 500
+            derivativeAt = Wavelength1 - StartPL
+            Wavelength2 = 510
+            derivativeAt2 = Wavelength2 - StartPL
             EqualityCheck = (PLY(derivativeAt) < PLY(derivativeAt2))
             If EqualityCheck Then
                 CrestAnalysisResult = CrestAnalysisResult & "1"
             Else
-                Even2nd = False
+                DiamondPattern2 = False
                 CrestAnalysisResult = CrestAnalysisResult & "0"
-                NullRegion = False
+                DiamondPattern1 = False
             End If
-            DiameterInPL = 510
-            derivativeAt = DiameterInPL - StartPL
-            DiameterInPL2 = 520
-            derivativeAt2 = DiameterInPL2 - StartPL
+            Wavelength1 = 510
+            derivativeAt = Wavelength1 - StartPL
+            Wavelength2 = 520
+            derivativeAt2 = Wavelength2 - StartPL
             EqualityCheck = (PLY(derivativeAt) < PLY(derivativeAt2))
             If EqualityCheck Then
                 CrestAnalysisResult = CrestAnalysisResult & "1"
             Else
-                Even2nd = False
+                DiamondPattern2 = False
                 CrestAnalysisResult = CrestAnalysisResult & "0"
-                NullRegion = False
+                DiamondPattern1 = False
             End If
-            DiameterInPL = 550
-            derivativeAt = DiameterInPL - StartPL
-            DiameterInPL2 = 560
-            derivativeAt2 = DiameterInPL2 - StartPL
+            Wavelength1 = 550
+            derivativeAt = Wavelength1 - StartPL
+            Wavelength2 = 560
+            derivativeAt2 = Wavelength2 - StartPL
             EqualityCheck = (PLY(derivativeAt) > PLY(derivativeAt2))
             If EqualityCheck Then
                 CrestAnalysisResult = CrestAnalysisResult & "1"
             Else
-                Even2nd = False
+                DiamondPattern2 = False
                 CrestAnalysisResult = CrestAnalysisResult & "0"
-                NullRegion = False
+                DiamondPattern1 = False
             End If
-            DiameterInPL = 560
-            derivativeAt = DiameterInPL - StartPL
-            DiameterInPL2 = 570
-            derivativeAt2 = DiameterInPL2 - StartPL
+            Wavelength1 = 560
+            derivativeAt = Wavelength1 - StartPL
+            Wavelength2 = 570
+            derivativeAt2 = Wavelength2 - StartPL
             EqualityCheck = (PLY(derivativeAt) > PLY(derivativeAt2))
             If EqualityCheck Then
                 CrestAnalysisResult = CrestAnalysisResult & "1"
             Else
-                Even2nd = False
+                DiamondPattern2 = False
                 CrestAnalysisResult = CrestAnalysisResult & "0"
-                NullRegion = False
+                DiamondPattern1 = False
             End If
-            DiameterInPL = 570
-            derivativeAt = DiameterInPL - StartPL
-            DiameterInPL2 = 580
-            derivativeAt2 = DiameterInPL2 - StartPL
+            Wavelength1 = 570
+            derivativeAt = Wavelength1 - StartPL
+            Wavelength2 = 580
+            derivativeAt2 = Wavelength2 - StartPL
             EqualityCheck = (PLY(derivativeAt) > PLY(derivativeAt2))
             If EqualityCheck Then
                 CrestAnalysisResult = CrestAnalysisResult & "1"
             Else
-                Even2nd = False
+                DiamondPattern2 = False
                 CrestAnalysisResult = CrestAnalysisResult & "0"
-                NullRegion = False
+                DiamondPattern1 = False
             End If
-            DiameterInPL = 580
-            derivativeAt = DiameterInPL - StartPL
-            DiameterInPL2 = 590
-            derivativeAt2 = DiameterInPL2 - StartPL
+            Wavelength1 = 580
+            derivativeAt = Wavelength1 - StartPL
+            Wavelength2 = 590
+            derivativeAt2 = Wavelength2 - StartPL
             EqualityCheck = (PLY(derivativeAt) > PLY(derivativeAt2))
             If EqualityCheck Then
                 CrestAnalysisResult = CrestAnalysisResult & "1"
             Else
-                Even2nd = False
+                DiamondPattern2 = False
                 CrestAnalysisResult = CrestAnalysisResult & "0"
-                NullRegion = False
+                DiamondPattern1 = False
             End If
-            DiameterInPL = 590
-            derivativeAt = DiameterInPL - StartPL
-            DiameterInPL2 = 600
-            derivativeAt2 = DiameterInPL2 - StartPL
+            Wavelength1 = 590
+            derivativeAt = Wavelength1 - StartPL
+            Wavelength2 = 600
+            derivativeAt2 = Wavelength2 - StartPL
             EqualityCheck = (PLY(derivativeAt) > PLY(derivativeAt2))
             If EqualityCheck Then
                 CrestAnalysisResult = CrestAnalysisResult & "1"
             Else
-                Even2nd = False
+                DiamondPattern2 = False
                 CrestAnalysisResult = CrestAnalysisResult & "0"
-                NullRegion = False
+                DiamondPattern1 = False
             End If
-            DiameterInPL = 600
-            derivativeAt = DiameterInPL - StartPL
-            DiameterInPL2 = 620
-            derivativeAt2 = DiameterInPL2 - StartPL
+            Wavelength1 = 600
+            derivativeAt = Wavelength1 - StartPL
+            Wavelength2 = 620
+            derivativeAt2 = Wavelength2 - StartPL
             EqualityCheck = (PLY(derivativeAt) > PLY(derivativeAt2))
             If EqualityCheck Then
                 CrestAnalysisResult = CrestAnalysisResult & "1"
             Else
-                Even2nd = False
+                DiamondPattern2 = False
                 CrestAnalysisResult = CrestAnalysisResult & "0"
-                NullRegion = False
+                DiamondPattern1 = False
             End If
-            DiameterInPL = 620
-            derivativeAt = DiameterInPL - StartPL
-            DiameterInPL2 = 640
-            derivativeAt2 = DiameterInPL2 - StartPL
+            Wavelength1 = 620
+            derivativeAt = Wavelength1 - StartPL
+            Wavelength2 = 640
+            derivativeAt2 = Wavelength2 - StartPL
             EqualityCheck = (PLY(derivativeAt) > PLY(derivativeAt2))
             If EqualityCheck Then
                 CrestAnalysisResult = CrestAnalysisResult & "1"
             Else
-                Even2nd = False
+                DiamondPattern2 = False
                 CrestAnalysisResult = CrestAnalysisResult & "0"
-                NullRegion = False
+                DiamondPattern1 = False
             End If
-            DiameterInPL = 640
-            derivativeAt = DiameterInPL - StartPL
-            DiameterInPL2 = 660
-            derivativeAt2 = DiameterInPL2 - StartPL
+            Wavelength1 = 640
+            derivativeAt = Wavelength1 - StartPL
+            Wavelength2 = 660
+            derivativeAt2 = Wavelength2 - StartPL
             EqualityCheck = (PLY(derivativeAt) > PLY(derivativeAt2))
             If EqualityCheck Then
                 CrestAnalysisResult = CrestAnalysisResult & "1"
             Else
-                Even2nd = False
+                DiamondPattern2 = False
                 CrestAnalysisResult = CrestAnalysisResult & "0"
-                NullRegion = False
+                DiamondPattern1 = False
             End If
 
-            Even2nd = False
-            CTANatDiam = True
-            If Even2nd Then
+            DiamondPattern2 = False
+            DP2Conclusion = True
+            If DiamondPattern2 Then
                 DblResult = ""
 
-                DiameterInPL = 425
-                derivativeAt = DiameterInPL - StartPL
-                DiameterInPL2 = 435
-                derivativeAt2 = DiameterInPL2 - StartPL
+                Wavelength1 = 425
+                derivativeAt = Wavelength1 - StartPL
+                Wavelength2 = 435
+                derivativeAt2 = Wavelength2 - StartPL
                 EqualityCheck = PLY(derivativeAt) > PLY(derivativeAt2)
                 If EqualityCheck Then
                     DblResult = DblResult & "0"
                 Else
                     DblResult = DblResult & "1"
                 End If
-                DiameterInPL = 435
-                derivativeAt = DiameterInPL - StartPL
-                DiameterInPL2 = 440
-                derivativeAt2 = DiameterInPL2 - StartPL
+                Wavelength1 = 435
+                derivativeAt = Wavelength1 - StartPL
+                Wavelength2 = 440
+                derivativeAt2 = Wavelength2 - StartPL
                 EqualityCheck = PLY(derivativeAt) > PLY(derivativeAt2)
                 If EqualityCheck Then
                     DblResult = DblResult & "0"
                 Else
                     DblResult = DblResult & "1"
                 End If
-                DiameterInPL = 446
-                derivativeAt = DiameterInPL - StartPL
-                DiameterInPL2 = 460
-                derivativeAt2 = DiameterInPL2 - StartPL
+                Wavelength1 = 446
+                derivativeAt = Wavelength1 - StartPL
+                Wavelength2 = 460
+                derivativeAt2 = Wavelength2 - StartPL
                 EqualityCheck = PLY(derivativeAt) < PLY(derivativeAt2)
                 If EqualityCheck Then
                     DblResult = DblResult & "0"
                 Else
                     DblResult = DblResult & "1"
                 End If
-                DiameterInPL = 471
-                derivativeAt = DiameterInPL - StartPL
-                DiameterInPL2 = 491
-                derivativeAt2 = DiameterInPL2 - StartPL
+                Wavelength1 = 471
+                derivativeAt = Wavelength1 - StartPL
+                Wavelength2 = 491
+                derivativeAt2 = Wavelength2 - StartPL
                 EqualityCheck = PLY(derivativeAt) > PLY(derivativeAt2)
                 If EqualityCheck Then
                     DblResult = DblResult & "0"
                 Else
                     DblResult = DblResult & "1"
                 End If
-                DiameterInPL = 505
-                derivativeAt = DiameterInPL - StartPL
-                DiameterInPL2 = 635
-                derivativeAt2 = DiameterInPL2 - StartPL
+                Wavelength1 = 505
+                derivativeAt = Wavelength1 - StartPL
+                Wavelength2 = 635
+                derivativeAt2 = Wavelength2 - StartPL
                 EqualityCheck = PLY(derivativeAt) < PLY(derivativeAt2)
                 If EqualityCheck Then
                     DblResult = DblResult & "0"
@@ -494,16 +494,16 @@ Partial Public Class Full
                 End If
                 CrestAnalysisResult = CrestAnalysisResult & " Dbl: " & DblResult
                 If DblResult = "11111" Then
-                    SideSegmentPass = True
+                    DblMet = True
                 Else
-                    SideSegmentPass = False
+                    DblMet = False
                 End If
 
                 SiVResult = ""
-                DiameterInPL = 730
-                derivativeAt = DiameterInPL - StartPL
-                DiameterInPL2 = 734
-                derivativeAt2 = DiameterInPL2 - StartPL
+                Wavelength1 = 730
+                derivativeAt = Wavelength1 - StartPL
+                Wavelength2 = 734
+                derivativeAt2 = Wavelength2 - StartPL
                 EqualityCheck = PLY(derivativeAt) > PLY(derivativeAt2)
                 If EqualityCheck Then
                     CrestAnalysisResult = CrestAnalysisResult & "0"
@@ -511,30 +511,30 @@ Partial Public Class Full
                 Else
                     SiVResult = SiVResult & "1"
                 End If
-                DiameterInPL = 734
-                derivativeAt = DiameterInPL - StartPL
-                DiameterInPL2 = 737
-                derivativeAt2 = DiameterInPL2 - StartPL
+                Wavelength1 = 734
+                derivativeAt = Wavelength1 - StartPL
+                Wavelength2 = 737
+                derivativeAt2 = Wavelength2 - StartPL
                 EqualityCheck = PLY(derivativeAt) > PLY(derivativeAt2)
                 If EqualityCheck Then
                     SiVResult = SiVResult & "0"
                 Else
                     SiVResult = SiVResult & "1"
                 End If
-                DiameterInPL = 738
-                derivativeAt = DiameterInPL - StartPL
-                DiameterInPL2 = 740
-                derivativeAt2 = DiameterInPL2 - StartPL
+                Wavelength1 = 738
+                derivativeAt = Wavelength1 - StartPL
+                Wavelength2 = 740
+                derivativeAt2 = Wavelength2 - StartPL
                 EqualityCheck = PLY(derivativeAt) < PLY(derivativeAt2)
                 If EqualityCheck Then
                     SiVResult = SiVResult & "0"
                 Else
                     SiVResult = SiVResult & "1"
                 End If
-                DiameterInPL = 740
-                derivativeAt = DiameterInPL - StartPL
-                DiameterInPL2 = 743
-                derivativeAt2 = DiameterInPL2 - StartPL
+                Wavelength1 = 740
+                derivativeAt = Wavelength1 - StartPL
+                Wavelength2 = 743
+                derivativeAt2 = Wavelength2 - StartPL
                 EqualityCheck = PLY(derivativeAt) < PLY(derivativeAt2)
                 If EqualityCheck Then
                     SiVResult = SiVResult & "0"
@@ -543,32 +543,32 @@ Partial Public Class Full
                 End If
                 CrestAnalysisResult = CrestAnalysisResult & " SiV: " & SiVResult
                 If SiVResult = "1111" Then
-                    Even4th = True
+                    SiVMet = True
                 Else
-                    Even4th = False
+                    SiVMet = False
                 End If
 
-                If SideSegmentPass Or Even4th Then
-                    CTANatDiam = True
+                If DblMet Or SiVMet Then
+                    DP2Conclusion = True
                 Else
-                    CTANatDiam = False
+                    DP2Conclusion = False
                 End If
 
-                If CTANatDiam Then
-                    NullRegion = False
+                If DP2Conclusion Then
+                    DiamondPattern1 = False
                 Else
-                    NullRegion = True
+                    DiamondPattern1 = True
                 End If
             Else
-                NullRegion = False
+                DiamondPattern1 = False
             End If
         End If
 
-        Pass = False
+        NatDiamFound = False
         ' Hits must be consecutive. With RequiredidCount 3, three passing spectra in a row set
         ' Conclusion 1. Any miss zeroes NatDiamCount and Conclusion, so the run starts over.
-        If NullRegion Then
-            Pass = True
+        If DiamondPattern1 Then
+            NatDiamFound = True
             ' The tank shows the current hit count in green, so progress toward RequiredidCount is
             ' visible before a pass.
             NatDiamCount = NatDiamCount + 1
@@ -586,9 +586,9 @@ Partial Public Class Full
             ' spectrum.
             Conclusion = 0
             If MaxUV > ProximitySensingLimitAdjusted Then                 'we have caught UV (UV protrusions) but no NatDiam.
-                ' Setting Pass here skips the Scanning branch below, so the red miss count stays
-                ' on the tank.
-                Pass = True                                                   '***v1.2.3 UVRef Test-add
+                ' Setting NatDiamFound here skips the Scanning branch below, so the red miss count
+                ' stays on the tank.
+                NatDiamFound = True                                           '***v1.2.3 UVRef Test-add
                 NotNatDiamCount = NotNatDiamCount + 1
                 ' The tank switches to the miss count in red while misses build toward
                 ' RequiredNoIDCount.
@@ -680,9 +680,9 @@ Partial Public Class Full
                 BeepedRefer = False
             End If
 
-            ' Scanning shows only when neither count advanced this cycle. Pass is True on a hit or
-            ' on a UV miss.
-            If Conclusion = 0 And Pass = False Then
+            ' Scanning shows only when neither count advanced this cycle. NatDiamFound is True on a
+            ' hit or on a UV miss.
+            If Conclusion = 0 And NatDiamFound = False Then
                 LabelScanning.ForeColor = Color.RoyalBlue
                 LabelScanning.Text = "     Scanning..."
                 LabelScanning.Refresh()

@@ -19,14 +19,14 @@ Partial Public Class Full
         Dim yDat As Object
         Dim yDat2 As Object
         Dim wavelengths As Object
-        Dim intervals As Double()
-        Dim splineData As Double()
+        Dim GridX As Double()
+        Dim GridY As Double()
         Dim LeftRedB As Integer
         Dim DP2Conclusion As Boolean
-        Dim DP2toTestString, TempString As String
-        Dim oldWavelength As Integer
-        Dim i, LVList1, LVList2 As Integer
-        Dim OUVMet, OSIVMet As Boolean
+        Dim DblResult, SiVResult As String
+        Dim MinWavelength As Integer
+        Dim i, MaxWavelength, MaxIntensity As Integer
+        Dim DblMet, SiVMet As Boolean
 
         ' All analysis, counting and display updates happen only while ScatterGraph1 is hidden.
         ' When it is visible, the counters and labels keep their last values.
@@ -45,24 +45,24 @@ Partial Public Class Full
             yDat2 = (CType(ScatterGraph1.Plots(0), XYPlot).GetYData)
             ' Math.Round uses banker's rounding, so 340.5 rounds to 340 and 341.5 to 342. The grid
             ' then starts and ends on whole nanometres.
-            oldWavelength = Math.Round(wavelengths(spectralMath.findSmallestElement(wavelengths)))
-            LVList1 = Math.Round(wavelengths(spectralMath.findLargestElement(wavelengths)))
-            LVList2 = Math.Round(yDat(spectralMath.findLargestElement(yDat)))
+            MinWavelength = Math.Round(wavelengths(spectralMath.findSmallestElement(wavelengths)))
+            MaxWavelength = Math.Round(wavelengths(spectralMath.findLargestElement(wavelengths)))
+            MaxIntensity = Math.Round(yDat(spectralMath.findLargestElement(yDat)))
             ' There is one slot per whole nanometre, including both ends. For example, 340 to 1020
             ' gives 681 entries, holding 340, 341, and so on up to 1020.
-            intervals = New Double(LVList1 - oldWavelength) {}
-            For i = 0 To LVList1 - oldWavelength
-                intervals(i) = oldWavelength + i
+            GridX = New Double(MaxWavelength - MinWavelength) {}
+            For i = 0 To MaxWavelength - MinWavelength
+                GridX(i) = MinWavelength + i
             Next
 
-            splineData = New Double(LVList1 - oldWavelength) {}
-            splineData = spectralMath.cubicSpline(wavelengths, yDat, intervals)
+            GridY = New Double(MaxWavelength - MinWavelength) {}
+            GridY = spectralMath.cubicSpline(wavelengths, yDat, GridX)
             'derivate data
-            yDat2 = spectralMath.derivative(intervals, splineData, 1)
+            yDat2 = spectralMath.derivative(GridX, GridY, 1)
 
             ' Plot 1 shows the derivative that the sign tests read. It was cleared at the start of
             ' this call, so it always shows the current scan.
-            ScatterGraph1.Plots(1).PlotXY(intervals, yDat2)
+            ScatterGraph1.Plots(1).PlotXY(GridX, yDat2)
 
             DiamondPattern1 = True
             ' Every wavelength is turned into an array index by subtracting LeftRedB. For example,
@@ -70,7 +70,7 @@ Partial Public Class Full
             ' index read is 412 - LeftRedB and the highest is 660 - LeftRedB. So the spectrum must
             ' start at or below 412 nm and hold enough points, or the late-bound reads throw
             ' IndexOutOfRangeException.
-            LeftRedB = intervals(0)
+            LeftRedB = GridX(0)
 
             ' Output data on diamond
             Diamond1 = ""
@@ -654,8 +654,8 @@ Partial Public Class Full
             End If
 
 
-            Dim DP1Met2 As Boolean
-            DP1Met2 = False
+            Dim PeakA As Boolean
+            PeakA = False
 
             Diamond1Temp = 490 - LeftRedB
             ScaleV1 = yDat2(Diamond1Temp)
@@ -671,7 +671,7 @@ Partial Public Class Full
 
                 If Kulmakerroin(Diamond1Temp, ScaleV1, Diamond1Temp2, ScaleV2) < 0 Then
 
-                    DP1Met2 = True
+                    PeakA = True
 
 
                 End If
@@ -951,17 +951,17 @@ Partial Public Class Full
 
                 If DiamondPattern2 Then
                     ' PL Diamond Part 2
-                    DP2toTestString = ""
+                    DblResult = ""
                     'find dip: 425-435
                     Diamond1Temp = 425 - LeftRedB
                     Diamond1Temp2 = 435 - LeftRedB
 
                     If yDat(Diamond1Temp) > yDat(Diamond1Temp2) Then
-                        DP2toTestString = DP2toTestString + "0"
+                        DblResult = DblResult + "0"
 
 
                     Else
-                        DP2toTestString = DP2toTestString + "1"
+                        DblResult = DblResult + "1"
 
                     End If
 
@@ -970,11 +970,11 @@ Partial Public Class Full
                     Diamond1Temp2 = 440 - LeftRedB
 
                     If yDat(Diamond1Temp) > yDat(Diamond1Temp2) Then
-                        DP2toTestString = DP2toTestString + "0"
+                        DblResult = DblResult + "0"
 
 
                     Else
-                        DP2toTestString = DP2toTestString + "1"
+                        DblResult = DblResult + "1"
                     End If
 
                     'find dip: 446-460
@@ -982,11 +982,11 @@ Partial Public Class Full
                     Diamond1Temp2 = 460 - LeftRedB
 
                     If yDat(Diamond1Temp) < yDat(Diamond1Temp2) Then
-                        DP2toTestString = DP2toTestString + "0"
+                        DblResult = DblResult + "0"
 
 
                     Else
-                        DP2toTestString = DP2toTestString + "1"
+                        DblResult = DblResult + "1"
                     End If
                     'find peak 471-491
 
@@ -994,11 +994,11 @@ Partial Public Class Full
                     Diamond1Temp2 = 491 - LeftRedB
 
                     If yDat(Diamond1Temp) > yDat(Diamond1Temp2) Then
-                        DP2toTestString = DP2toTestString + "0"
+                        DblResult = DblResult + "0"
 
 
                     Else
-                        DP2toTestString = DP2toTestString + "1"
+                        DblResult = DblResult + "1"
                     End If
 
                     'find double peak: 505-635
@@ -1006,23 +1006,23 @@ Partial Public Class Full
                     Diamond1Temp2 = 635 - LeftRedB
 
                     If yDat(Diamond1Temp) < yDat(Diamond1Temp2) Then
-                        DP2toTestString = DP2toTestString + "0"
+                        DblResult = DblResult + "0"
 
 
                     Else
-                        DP2toTestString = DP2toTestString + "1"
+                        DblResult = DblResult + "1"
                     End If
 
-                    Diamond1 = Diamond1 + " Dbl: " + DP2toTestString
+                    Diamond1 = Diamond1 + " Dbl: " + DblResult
 
                     'Sequence
-                    If DP2toTestString = "11111" Then
-                        OUVMet = True
-                    Else : OUVMet = False
+                    If DblResult = "11111" Then
+                        DblMet = True
+                    Else : DblMet = False
 
                     End If
 
-                    TempString = ""
+                    SiVResult = ""
 
                     'u
                     Diamond1Temp = 730 - LeftRedB
@@ -1030,11 +1030,11 @@ Partial Public Class Full
 
                     If yDat(Diamond1Temp) > yDat(Diamond1Temp2) Then
                         Diamond1 = Diamond1 + "0"
-                        TempString = TempString + "0"
+                        SiVResult = SiVResult + "0"
 
 
                     Else
-                        TempString = TempString + "1"
+                        SiVResult = SiVResult + "1"
                     End If
 
                     '2nd v
@@ -1042,22 +1042,22 @@ Partial Public Class Full
                     Diamond1Temp2 = 737 - LeftRedB
 
                     If yDat(Diamond1Temp) > yDat(Diamond1Temp2) Then
-                        TempString = TempString + "0"
+                        SiVResult = SiVResult + "0"
 
 
                     Else
-                        TempString = TempString + "1"
+                        SiVResult = SiVResult + "1"
                     End If
 
                     Diamond1Temp = 738 - LeftRedB
                     Diamond1Temp2 = 740 - LeftRedB
 
                     If yDat(Diamond1Temp) < yDat(Diamond1Temp2) Then
-                        TempString = TempString + "0"
+                        SiVResult = SiVResult + "0"
 
 
                     Else
-                        TempString = TempString + "1"
+                        SiVResult = SiVResult + "1"
                     End If
 
                     'u
@@ -1065,25 +1065,25 @@ Partial Public Class Full
                     Diamond1Temp2 = 743 - LeftRedB
 
                     If yDat(Diamond1Temp) < yDat(Diamond1Temp2) Then
-                        TempString = TempString + "0"
+                        SiVResult = SiVResult + "0"
 
 
                     Else
-                        TempString = TempString + "1"
+                        SiVResult = SiVResult + "1"
                     End If
 
                     'Sequence
-                    Diamond1 = Diamond1 + " SiV: " + TempString
+                    Diamond1 = Diamond1 + " SiV: " + SiVResult
 
-                    If TempString = "1111" Then
-                        OSIVMet = True
-                    Else : OSIVMet = False
+                    If SiVResult = "1111" Then
+                        SiVMet = True
+                    Else : SiVMet = False
 
                     End If
 
                     ' END Part II
 
-                    If OUVMet Or OSIVMet Then
+                    If DblMet Or SiVMet Then
                         DP2Conclusion = True
                     Else
                         DP2Conclusion = False
