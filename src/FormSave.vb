@@ -27,15 +27,15 @@ Public Class FormSave
         End With
 
         If (SaveFileDialog1.ShowDialog() = Windows.Forms.DialogResult.OK) Then
-            Dim FolderFilesPath As String
-            Dim FolderName As String
-            FolderFilesPath = System.IO.Path.GetDirectoryName(SaveFileDialog1.FileName)
-            FolderName = System.IO.Path.GetFileNameWithoutExtension(SaveFileDialog1.FileName)
+            Dim FolderPath As String
+            Dim SpectrumName As String
+            FolderPath = System.IO.Path.GetDirectoryName(SaveFileDialog1.FileName)
+            SpectrumName = System.IO.Path.GetFileNameWithoutExtension(SaveFileDialog1.FileName)
 
             Try
                 ' The file always gets a .txt extension in the chosen folder, whatever extension
                 ' was picked. For example, choosing "a.rruff" writes "a.txt".
-                myWriter = New System.IO.StreamWriter(FolderFilesPath + "\" + FolderName + ".txt")
+                myWriter = New System.IO.StreamWriter(FolderPath + "\" + SpectrumName + ".txt")
                 myWriter.NewLine = vbCrLf
                 myWriter.WriteLine("########################################################")
                 myWriter.WriteLine("# Contoso - Contoso Gem Devices")
@@ -173,8 +173,8 @@ Public Class FormSave
             ' colours afterwards.
             If (SaveFileDialog1.ShowDialog() = Windows.Forms.DialogResult.OK) Then
                 Dim bmp As Bitmap
-                Dim FolderFilesPath As String
-                Dim FolderName As String
+                Dim PictureName As String
+                Dim FolderPath As String
 
                 ' ChangeImage stores the live colours and widths in the OriginalLayout fields
                 ' before restyling. ChangeImageBack reads them back, so it has to run after
@@ -226,15 +226,15 @@ Public Class FormSave
 
                 'get the directory and file path
                 SaveFileDialog1.RestoreDirectory = True
-                ' For "C:\data\a.png", FolderFilesPath is "a.png" and FolderName ends up
+                ' For "C:\data\a.png", PictureName is "a.png" and FolderPath ends up
                 ' "C:\data\". Replace removes every occurrence of the file name, not only the
                 ' trailing one.
-                FolderFilesPath = System.IO.Path.GetFileName(SaveFileDialog1.FileName)
-                FolderName = System.IO.Path.GetFullPath(SaveFileDialog1.FileName)
+                PictureName = System.IO.Path.GetFileName(SaveFileDialog1.FileName)
+                FolderPath = System.IO.Path.GetFullPath(SaveFileDialog1.FileName)
 
                 'replace the filename with blank to get the path only
-                FolderName = Replace(FolderName, FolderFilesPath, "")
-                FolderName = Replace(FolderName, "/", "\")
+                FolderPath = Replace(FolderPath, PictureName, "")
+                FolderPath = Replace(FolderPath, "/", "\")
             Else
             End If
 
@@ -271,8 +271,8 @@ Public Class FormSave
             ' width change for the capture.
             If (SaveFileDialog1.ShowDialog() = Windows.Forms.DialogResult.OK) Then
                 Dim bmp As Bitmap
-                Dim FolderFilesPath As String
-                Dim FolderName As String
+                Dim PictureName As String
+                Dim FolderPath As String
 
                 If LibraryExists And WasteMode Then
                     Full.ScatterGraph1.Width = Full.ScatterGraph1.Width + PauseGraphShift
@@ -310,12 +310,12 @@ Public Class FormSave
 
                 'get the directory and file path
                 SaveFileDialog1.RestoreDirectory = True
-                FolderFilesPath = System.IO.Path.GetFileName(SaveFileDialog1.FileName)
-                FolderName = System.IO.Path.GetFullPath(SaveFileDialog1.FileName)
+                PictureName = System.IO.Path.GetFileName(SaveFileDialog1.FileName)
+                FolderPath = System.IO.Path.GetFullPath(SaveFileDialog1.FileName)
 
                 'replace the filename with blank to get the path only
-                FolderName = Replace(FolderName, FolderFilesPath, "")
-                FolderName = Replace(FolderName, "/", "\")
+                FolderPath = Replace(FolderPath, PictureName, "")
+                FolderPath = Replace(FolderPath, "/", "\")
             Else
             End If
 

@@ -222,14 +222,14 @@ Partial Public Class Full
     ' Wavelengths are re-read from the device on each call, so Drift is applied once to fresh
     ' values and never piles up over repeated scans.
     wavelengths = wrapper.getWavelengths(spectrometerIndex)
-    Dim TMPCounter As Integer
+    Dim k As Integer
     Dim WaveLow As Integer
     Dim WAveHight As Integer
 
     ' Every wavelength is shifted down by Drift before use, e.g. 500.4 nm with Drift 0.4 becomes
     ' 500.0 nm.
-    For TMPCounter = 0 To UBound(wavelengths)
-      wavelengths(TMPCounter) = wavelengths(TMPCounter) - Drift
+    For k = 0 To UBound(wavelengths)
+      wavelengths(k) = wavelengths(k) - Drift
     Next
 
     UserTrimMin = TrimMin
@@ -251,39 +251,39 @@ Partial Public Class Full
 
 
     'Animate starting scan
-    Dim TimeOutic As Integer
+    Dim AnimationDelay As Integer
     LabelScanning.Visible = True
-    TimeOutic = 20
+    AnimationDelay = 20
     LabelScanning.Text = "     S"
     LabelScanning.Refresh()
-    Thread.Sleep(TimeOutic)
+    Thread.Sleep(AnimationDelay)
     LabelScanning.Text = "     Sc"
     LabelScanning.Refresh()
-    Thread.Sleep(TimeOutic)
+    Thread.Sleep(AnimationDelay)
     LabelScanning.Text = "     Sca"
     LabelScanning.Refresh()
-    Thread.Sleep(TimeOutic)
+    Thread.Sleep(AnimationDelay)
     LabelScanning.Text = "     Scan"
     LabelScanning.Refresh()
-    Thread.Sleep(TimeOutic)
+    Thread.Sleep(AnimationDelay)
     LabelScanning.Text = "     Scann"
     LabelScanning.Refresh()
-    Thread.Sleep(TimeOutic)
+    Thread.Sleep(AnimationDelay)
     LabelScanning.Text = "     Scanni"
     LabelScanning.Refresh()
-    Thread.Sleep(TimeOutic)
+    Thread.Sleep(AnimationDelay)
     LabelScanning.Text = "     Scannin"
     LabelScanning.Refresh()
-    Thread.Sleep(TimeOutic)
+    Thread.Sleep(AnimationDelay)
     LabelScanning.Text = "     Scanning"
     LabelScanning.Refresh()
-    Thread.Sleep(TimeOutic)
+    Thread.Sleep(AnimationDelay)
     LabelScanning.Text = "     Scanning."
     LabelScanning.Refresh()
-    Thread.Sleep(TimeOutic)
+    Thread.Sleep(AnimationDelay)
     LabelScanning.Text = "     Scanning.."
     LabelScanning.Refresh()
-    Thread.Sleep(TimeOutic)
+    Thread.Sleep(AnimationDelay)
     LabelScanning.Text = "     Scanning..."
     LabelScanning.Refresh()
 

@@ -31,37 +31,37 @@ Partial Public Class Full
         DiamondsTable.Columns.Add("Column3")
 
         Dim ReferenceListreader As New StreamReader(ReferenceListFullName)
-        Dim stream As String = ReferenceListreader.ReadToEnd()
+        Dim Content As String = ReferenceListreader.ReadToEnd()
         ' vbNewLine is converted to its first character here, so the text splits on carriage
         ' returns only. Each following piece keeps its leading line feed, which the loop strips.
-        Dim lines() As String = stream.Split(New String(vbNewLine, 1))
+        Dim lines() As String = Content.Split(New String(vbNewLine, 1))
         ReferenceListreader.Close()
 
         Dim LineCount As Integer = 0
-        Dim linee As String
+        Dim currentLine As String
         Dim data() As Object
 
         ' Stops one short of the last piece, so text after the final line break is never read. The
         ' file needs a trailing line break for its last entry to appear.
         For i As Integer = 0 To UBound(lines) - 1
-            linee = lines(i)
-            linee = Replace(linee, vbLf, "")
-            linee = Replace(linee, vbCrLf, "")
-            linee = Replace(linee, vbCr, "")
-            linee = Replace(linee, vbTab, "")
-            linee = Trim(linee)
+            currentLine = lines(i)
+            currentLine = Replace(currentLine, vbLf, "")
+            currentLine = Replace(currentLine, vbCrLf, "")
+            currentLine = Replace(currentLine, vbCr, "")
+            currentLine = Replace(currentLine, vbTab, "")
+            currentLine = Trim(currentLine)
             ' An asterisk in the file becomes a line break in the displayed text.
-            linee = Replace(linee, "*", vbNewLine)
+            currentLine = Replace(currentLine, "*", vbNewLine)
 
 
             ' Skips comment lines starting with # and blank lines.
-            If Not Strings.Left(linee, 1) = "#" And Len(linee) > 0 Then
+            If Not Strings.Left(currentLine, 1) = "#" And Len(currentLine) > 0 Then
 
                 ' Case-sensitive prefix test. Every entry line needs at least three ;-separated
                 ' fields, or data(2) throws.
-                If Strings.Left(linee, 7) = "Diamond" Or Strings.Left(linee, 14) = "Synth. diamond" Then
+                If Strings.Left(currentLine, 7) = "Diamond" Or Strings.Left(currentLine, 14) = "Synth. diamond" Then
 
-                    data = Split(linee, ";")
+                    data = Split(currentLine, ";")
                     Reflist(0) = Trim(data(0))
                     Reflist(1) = Trim(data(1))
                     Reflist(2) = Trim(data(2))
@@ -124,21 +124,21 @@ Partial Public Class Full
         LineCount = 0
 
         For i As Integer = 0 To UBound(lines) - 1
-            linee = lines(i)
-            linee = Replace(linee, vbLf, "")
-            linee = Replace(linee, vbCrLf, "")
-            linee = Replace(linee, vbCr, "")
-            linee = Replace(linee, vbTab, "")
-            linee = Trim(linee)
-            linee = Replace(linee, "*", vbNewLine)
+            currentLine = lines(i)
+            currentLine = Replace(currentLine, vbLf, "")
+            currentLine = Replace(currentLine, vbCrLf, "")
+            currentLine = Replace(currentLine, vbCr, "")
+            currentLine = Replace(currentLine, vbTab, "")
+            currentLine = Trim(currentLine)
+            currentLine = Replace(currentLine, "*", vbNewLine)
 
-            If Not Strings.Left(linee, 1) = "#" And Len(linee) > 0 Then
+            If Not Strings.Left(currentLine, 1) = "#" And Len(currentLine) > 0 Then
                 ' Coloured stones are every remaining entry. This is the exact complement of the
                 ' diamond test, so each entry lands in exactly one group.
-                If Not Strings.Left(linee, 7) = "Diamond" Then
-                    If Not Strings.Left(linee, 14) = "Synth. diamond" Then
+                If Not Strings.Left(currentLine, 7) = "Diamond" Then
+                    If Not Strings.Left(currentLine, 14) = "Synth. diamond" Then
 
-                        data = Split(linee, ";")
+                        data = Split(currentLine, ";")
                         Reflist(0) = Trim(data(0))
                         Reflist(1) = Trim(data(1))
                         Reflist(2) = Trim(data(2))
@@ -212,44 +212,44 @@ Partial Public Class Full
 
         If fileExists Then
             Dim sr As New StreamReader(path)
-            Dim stream As String = sr.ReadToEnd()
-            Dim lines() As String = stream.Split(New String(vbNewLine, 1))
+            Dim Content As String = sr.ReadToEnd()
+            Dim lines() As String = Content.Split(New String(vbNewLine, 1))
             sr.Close()
 
-            Dim Xml() As Double
-            Dim Yml() As Double
+            Dim XValues() As Double
+            Dim YValues() As Double
 
             Dim dataArray() As Object
             Dim LineCount As Integer = 0
-            Dim linee As String
+            Dim currentLine As String
 
             For i As Integer = 0 To UBound(lines)
-                linee = lines(i)
-                linee = Replace(linee, vbLf, "")
-                linee = Replace(linee, vbCrLf, "")
-                linee = Replace(linee, vbCr, "")
-                linee = Trim(linee)
+                currentLine = lines(i)
+                currentLine = Replace(currentLine, vbLf, "")
+                currentLine = Replace(currentLine, vbCrLf, "")
+                currentLine = Replace(currentLine, vbCr, "")
+                currentLine = Trim(currentLine)
 
                 ' A line starting with #EOF ends the data. Lines after it are ignored.
-                If Strings.Left(linee, 4) = "#EOF" Then Exit For
+                If Strings.Left(currentLine, 4) = "#EOF" Then Exit For
 
                 ' Every other line holding a comma or a tab is read as an X,Y point; blank lines
                 ' and "#" comments are skipped.
-                If Not Strings.Left(linee, 1) = "#" AndAlso (InStr(linee, ",") > 0 OrElse InStr(linee, vbTab) > 0) Then
-                    ReDim Preserve Xml(LineCount)
-                    ReDim Preserve Yml(LineCount)
+                If Not Strings.Left(currentLine, 1) = "#" AndAlso (InStr(currentLine, ",") > 0 OrElse InStr(currentLine, vbTab) > 0) Then
+                    ReDim Preserve XValues(LineCount)
+                    ReDim Preserve YValues(LineCount)
 
                     ' A comma takes priority over a tab as the separator.
-                    If InStr(linee, ",") Then
-                        dataArray = Split(linee, ",")
-                    ElseIf InStr(linee, vbTab) Then
-                        dataArray = Split(linee, vbTab)
+                    If InStr(currentLine, ",") Then
+                        dataArray = Split(currentLine, ",")
+                    ElseIf InStr(currentLine, vbTab) Then
+                        dataArray = Split(currentLine, vbTab)
                     End If
 
                     ' Val reads the leading number with a dot decimal and gives 0 for non-numeric
                     ' text.
-                    Xml(LineCount) = Val(Trim(dataArray(0)))
-                    Yml(LineCount) = Val(Trim(dataArray(1)))
+                    XValues(LineCount) = Val(Trim(dataArray(0)))
+                    YValues(LineCount) = Val(Trim(dataArray(1)))
 
                     LineCount += 1
                 Else
@@ -261,7 +261,7 @@ Partial Public Class Full
             ScatterGraph1.Plots(3).Visible = False
 
             ScatterGraph1.Plots(0).ClearData()
-            ScatterGraph1.Plots(0).PlotXY(Xml, Yml)
+            ScatterGraph1.Plots(0).PlotXY(XValues, YValues)
 
         End If
 

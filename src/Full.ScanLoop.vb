@@ -207,15 +207,15 @@ Partial Public Class Full
                 End If
             Next
 
-            Dim jooh As Double
-            jooh = 0
+            Dim TrimRangePeak As Double
+            TrimRangePeak = 0
             For i = 0 To pixels.Length - 1
-                ' jooh is the dark-subtracted peak within both the trim range and the usable pixel
-                ' span. It sets the target height for the calibrated curve.
+                ' TrimRangePeak is the dark-subtracted peak within both the trim range and the usable
+                ' pixel span. It sets the target height for the calibrated curve.
                 If wavelengths(i) >= TrimMin And wavelengths(i) <= TrimMax Then
                     If i >= FirstPixelOfTheSpectrometer And i <= LastPixelOfTheSpectrometer Then
-                        If pixels(i) - Dark(i) > jooh Then
-                            jooh = pixels(i) - Dark(i)
+                        If pixels(i) - Dark(i) > TrimRangePeak Then
+                            TrimRangePeak = pixels(i) - Dark(i)
                         End If
                     End If
                 End If
@@ -304,12 +304,12 @@ Partial Public Class Full
                 Next
 
                 ' This rescales the calibrated curve so its peak inside TrimMin..TrimMax equals
-                ' the dark-subtracted raw peak jooh. For example, jooh 20000 and MaxOfFull 4
-                ' multiply every element by 5000. The loop covers all pixels, including ones
-                ' outside the usable span.
-                If jooh > 0 Then
+                ' the dark-subtracted raw peak TrimRangePeak. For example, TrimRangePeak 20000 and
+                ' MaxOfFull 4 multiply every element by 5000. The loop covers all pixels, including
+                ' ones outside the usable span.
+                If TrimRangePeak > 0 Then
                     For i = 0 To pixels.Length - 1
-                        b(i) = jooh / MaxOfFull * b(i)
+                        b(i) = TrimRangePeak / MaxOfFull * b(i)
 
                     Next
                 Else
@@ -331,9 +331,9 @@ Partial Public Class Full
 
                 yData = CType(ScatterGraph1.Plots(2), XYPlot).GetYData
                 xData = CType(ScatterGraph1.Plots(2), XYPlot).GetXData
-                Dim i_ As Integer
-                Dim maxY As Integer
-                Dim f As Integer
+                Dim MaxWavelength As Integer
+                Dim MaxIntensity As Integer
+                Dim MinWavelength As Integer
                 Dim NewXData() As Double
                 Dim newYdata() As Double
 
@@ -341,15 +341,15 @@ Partial Public Class Full
                 ' This resamples onto a 1 nm grid from the rounded lowest to the rounded highest
                 ' wavelength. For example, 340.4..1020.6 nm becomes 340..1021, which is 682
                 ' points.
-                f = Math.Round(xData(spectralMath.findSmallestElement(xData)))
-                i_ = Math.Round(xData(spectralMath.findLargestElement(xData)))
-                maxY = Math.Round(yData(spectralMath.findLargestElement(yData)))
-                ReDim NewXData(0 To i_ - f)
-                ReDim newYdata(0 To i_ - f)
+                MinWavelength = Math.Round(xData(spectralMath.findSmallestElement(xData)))
+                MaxWavelength = Math.Round(xData(spectralMath.findLargestElement(xData)))
+                MaxIntensity = Math.Round(yData(spectralMath.findLargestElement(yData)))
+                ReDim NewXData(0 To MaxWavelength - MinWavelength)
+                ReDim newYdata(0 To MaxWavelength - MinWavelength)
 
 
-                For j = 0 To i_ - f
-                    NewXData(j) = f + j
+                For j = 0 To MaxWavelength - MinWavelength
+                    NewXData(j) = MinWavelength + j
                 Next
 
 

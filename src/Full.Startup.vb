@@ -48,9 +48,9 @@ Partial Public Class Full
 
         ' Without Settings.ini, all configuration below is skipped and the timer still starts with
         ' whatever the fields already hold.
-        Dim FileLjubljana = My.Computer.FileSystem.FileExists(App_Path() & "\Settings.ini")
+        Dim SettingsFileExists = My.Computer.FileSystem.FileExists(App_Path() & "\Settings.ini")
 
-        If FileLjubljana = True Then
+        If SettingsFileExists = True Then
 
             Dim ProgramIni = New IniFile(App_Path() & "\Settings.ini")
 
