@@ -3,7 +3,6 @@ Public Class FormSave
         'SAVE DATA IN *.txt FILE
         Dim FileName As String
         Dim FileNameMD5 As String
-        Dim FilePath As String
         Dim myWriter As System.IO.StreamWriter
         Dim xs, ys As Object
         Dim i As Integer
@@ -235,7 +234,6 @@ Public Class FormSave
                 'replace the filename with blank to get the path only
                 FolderPath = Replace(FolderPath, PictureName, "")
                 FolderPath = Replace(FolderPath, "/", "\")
-            Else
             End If
 
         Catch ex As Exception
@@ -316,7 +314,6 @@ Public Class FormSave
                 'replace the filename with blank to get the path only
                 FolderPath = Replace(FolderPath, PictureName, "")
                 FolderPath = Replace(FolderPath, "/", "\")
-            Else
             End If
 
         Catch ex As Exception

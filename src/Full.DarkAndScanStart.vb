@@ -10,7 +10,7 @@ Partial Public Class Full
   ''' has a matching background.
   ''' </summary>
   Private Sub FullDark()
-    Dim Results() As Double = New Double((5000)) {}
+    Dim Results() As Double
     Dim k As Integer
     ' The first two captures use a shorter exposure on a USB4000 (1250 and 2500) than on other
     ' models (5000 for both). All later captures use the same times on every model.
@@ -223,8 +223,6 @@ Partial Public Class Full
     ' values and never piles up over repeated scans.
     wavelengths = wrapper.getWavelengths(spectrometerIndex)
     Dim k As Integer
-    Dim WaveLow As Integer
-    Dim WAveHight As Integer
 
     ' Every wavelength is shifted down by Drift before use, e.g. 500.4 nm with Drift 0.4 becomes
     ' 500.0 nm.
@@ -235,11 +233,9 @@ Partial Public Class Full
     UserTrimMin = TrimMin
     UserTrimMax = TrimMax
 
-    WaveLow = CType(wavelengths(FirstPixelOfTheSpectrometer), Integer)
-    WAveHight = CType(wavelengths(UBound(wavelengths)), Integer)
 
 
-    ScatterGraph1.XAxes(0).Range = New Range(CType(TrimMin, Double), CType(TrimMax, Double))
+    ScatterGraph1.XAxes(0).Range = New Range(TrimMin, TrimMax)
 
 
     ScatterGraph1.XAxes(0).Range = New Range(300, 1000)

@@ -143,7 +143,7 @@ Partial Public Class Full
                 Dim FileExists As Boolean
                 FileExists = My.Computer.FileSystem.FileExists(ReferenceFile)
                 If FileExists = True Then
-                    Dim YValue, NormFactor As Double
+                    Dim NormFactor As Double
                     NormFactor = 0
                     Dim Xarr As Object = ScatterGraph1.Plots(0).GetXData
                     Dim Yarr As Object = ScatterGraph1.Plots(0).GetYData
@@ -193,8 +193,6 @@ Partial Public Class Full
                             ArrWL(n) = Val(Trim(WLArray(0)))
                             ArrIS(n) = Val(Trim(WLArray(1)))
                             n = n + 1
-                        Else
-
                         End If
                     Next
                     Dim NormArrIS(), MaxIS As Double

@@ -10,9 +10,8 @@ Partial Public Class Full
     'For natural diamond sensing
     Public Sub DoNatDiamPLAnalysis(Optional ByVal Saturated As Boolean = False)
         Dim Wavelength1, derivativeAt, Wavelength2, derivativeAt2 As Double
-        Dim StartPL, EndPL As Integer
+        Dim StartPL As Integer
         Dim Slope1, Slope2 As Double
-        Dim PLPosition1, PLPosition2 As Double
         Dim CrestAnalysisResult As String
         Dim EqualityCheck As Boolean
         Dim NatDiamFound As Boolean
@@ -39,18 +38,13 @@ Partial Public Class Full
         End If
 
         Dim PLX, PLY, PLDerivatives As Object
-        PLX = CType(ScatterGraph1.Plots(0), XYPlot).GetXData
-        PLY = CType(ScatterGraph1.Plots(0), XYPlot).GetYData
-        ' This starts as plot 0's Y data. The derivative call below replaces it, and the result is
-        ' drawn on plot 1.
-        PLDerivatives = CType(ScatterGraph1.Plots(0), XYPlot).GetYData
+        PLX = ScatterGraph1.Plots(0).GetXData
+        PLY = ScatterGraph1.Plots(0).GetYData
 
         ' Rounding the bounds makes GridX a grid with a step of 1. For example, X from 339.6 to
         ' 1020.3 gives 340..1020, which is 681 points, with StartPL 340.
         Dim MinWavelength As Integer = Round(PLX(spectralMath.findSmallestElement(PLX)))
         Dim MaxWavelength As Integer = Round(PLX(spectralMath.findLargestElement(PLX)))
-
-        Dim MaxIntensity As Integer = Round(PLY(spectralMath.findLargestElement(PLY)))
 
         ' The upper bound is Max - Min, so the array holds Max - Min + 1 values, which covers both
         ' ends.
@@ -59,8 +53,7 @@ Partial Public Class Full
             GridX(i) = MinWavelength + i
         Next
 
-        Dim GridY(MaxWavelength - MinWavelength) As Double
-        GridY = spectralMath.cubicSpline(PLX, PLY, GridX)
+        Dim GridY As Double() = spectralMath.cubicSpline(PLX, PLY, GridX)
         ' The slopes and intensities below are read at nanometre offsets, so both come from the
         ' 1 nm grid.
         PLY = GridY

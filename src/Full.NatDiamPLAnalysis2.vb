@@ -25,7 +25,7 @@ Partial Public Class Full
         Dim DP2Conclusion As Boolean
         Dim DblResult, SiVResult As String
         Dim MinWavelength As Integer
-        Dim i, MaxWavelength, MaxIntensity As Integer
+        Dim i, MaxWavelength As Integer
         Dim DblMet, SiVMet As Boolean
 
         ' All analysis, counting and display updates happen only while ScatterGraph1 is hidden.
@@ -40,14 +40,12 @@ Partial Public Class Full
                 End If
             End If
 
-            wavelengths = (CType(ScatterGraph1.Plots(0), XYPlot).GetXData)
-            yDat = (CType(ScatterGraph1.Plots(0), XYPlot).GetYData)
-            yDat2 = (CType(ScatterGraph1.Plots(0), XYPlot).GetYData)
+            wavelengths = ScatterGraph1.Plots(0).GetXData
+            yDat = ScatterGraph1.Plots(0).GetYData
             ' Math.Round uses banker's rounding, so 340.5 rounds to 340 and 341.5 to 342. The grid
             ' then starts and ends on whole nanometres.
             MinWavelength = Math.Round(wavelengths(spectralMath.findSmallestElement(wavelengths)))
             MaxWavelength = Math.Round(wavelengths(spectralMath.findLargestElement(wavelengths)))
-            MaxIntensity = Math.Round(yDat(spectralMath.findLargestElement(yDat)))
             ' There is one slot per whole nanometre, including both ends. For example, 340 to 1020
             ' gives 681 entries, holding 340, 341, and so on up to 1020.
             GridX = New Double(MaxWavelength - MinWavelength) {}
@@ -55,7 +53,6 @@ Partial Public Class Full
                 GridX(i) = MinWavelength + i
             Next
 
-            GridY = New Double(MaxWavelength - MinWavelength) {}
             GridY = spectralMath.cubicSpline(wavelengths, yDat, GridX)
             'derivate data
             yDat2 = spectralMath.derivative(GridX, GridY, 1)

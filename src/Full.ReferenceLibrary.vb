@@ -32,9 +32,9 @@ Partial Public Class Full
 
         Dim ReferenceListreader As New StreamReader(ReferenceListFullName)
         Dim Content As String = ReferenceListreader.ReadToEnd()
-        ' vbNewLine is converted to its first character here, so the text splits on carriage
-        ' returns only. Each following piece keeps its leading line feed, which the loop strips.
-        Dim lines() As String = Content.Split(New String(vbNewLine, 1))
+        ' The text splits on carriage returns only. Each following piece keeps its leading line
+        ' feed, which the loop strips.
+        Dim lines() As String = Content.Split(vbCr)
         ReferenceListreader.Close()
 
         Dim LineCount As Integer = 0
@@ -213,7 +213,7 @@ Partial Public Class Full
         If fileExists Then
             Dim sr As New StreamReader(path)
             Dim Content As String = sr.ReadToEnd()
-            Dim lines() As String = Content.Split(New String(vbNewLine, 1))
+            Dim lines() As String = Content.Split(vbCr)
             sr.Close()
 
             Dim XValues() As Double
@@ -252,7 +252,6 @@ Partial Public Class Full
                     YValues(LineCount) = Val(Trim(dataArray(1)))
 
                     LineCount += 1
-                Else
                 End If
             Next
 

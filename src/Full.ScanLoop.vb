@@ -2,7 +2,6 @@ Imports SPAM
 Imports System.ComponentModel
 Imports NationalInstruments.UI
 Imports NationalInstruments.UI.WindowsForms
-Imports OmniDriverSPAM
 Partial Public Class Full
     Inherits System.Windows.Forms.Form
 
@@ -276,7 +275,6 @@ Partial Public Class Full
                         If wavelengths(i) >= TrimMin And wavelengths(i) <= TrimMax Then
                             If b(i) > MaxOfFull Then
                                 MaxOfFull = b(i)
-                            Else
                             End If
 
 
@@ -312,8 +310,6 @@ Partial Public Class Full
                         b(i) = TrimRangePeak / MaxOfFull * b(i)
 
                     Next
-                Else
-
                 End If
             End If
 
@@ -329,10 +325,9 @@ Partial Public Class Full
                 Dim xData As Object
                 Dim yData As Object
 
-                yData = CType(ScatterGraph1.Plots(2), XYPlot).GetYData
-                xData = CType(ScatterGraph1.Plots(2), XYPlot).GetXData
+                yData = ScatterGraph1.Plots(2).GetYData
+                xData = ScatterGraph1.Plots(2).GetXData
                 Dim MaxWavelength As Integer
-                Dim MaxIntensity As Integer
                 Dim MinWavelength As Integer
                 Dim NewXData() As Double
                 Dim newYdata() As Double
@@ -343,9 +338,7 @@ Partial Public Class Full
                 ' points.
                 MinWavelength = Math.Round(xData(spectralMath.findSmallestElement(xData)))
                 MaxWavelength = Math.Round(xData(spectralMath.findLargestElement(xData)))
-                MaxIntensity = Math.Round(yData(spectralMath.findLargestElement(yData)))
                 ReDim NewXData(0 To MaxWavelength - MinWavelength)
-                ReDim newYdata(0 To MaxWavelength - MinWavelength)
 
 
                 For j = 0 To MaxWavelength - MinWavelength
@@ -353,7 +346,6 @@ Partial Public Class Full
                 Next
 
 
-                ' The spline result replaces the array sized above.
                 newYdata = spectralMath.cubicSpline(xData, yData, NewXData)
 
 

@@ -174,7 +174,7 @@ Partial Public Class Full
             Dim delimiter(0) As Char
             delimiter(0) = vbCr
             ' Lines are split on CR only; any LF left at the start of a line is stripped below.
-            Dim lines() As String = Content.Split(CType(delimiter, Char()))
+            Dim lines() As String = Content.Split(delimiter)
             RadCalFile.Close()
 
             Dim PayloadIndex As Integer = 0
@@ -199,7 +199,6 @@ Partial Public Class Full
                     RadCalValues(PayloadIndex) = Val(Trim(Payload(0)))
                     PayloadIndex = PayloadIndex + 1
 
-                Else
                 End If
 
 

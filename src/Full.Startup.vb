@@ -20,7 +20,6 @@ Partial Public Class Full
         ' further down when the settings also mark an elevated user.
         If My.Computer.Keyboard.ShiftKeyDown = True Then
             FullRangeMode = True
-        Else
         End If
 
         Dim cmds As String() = System.Environment.GetCommandLineArgs()

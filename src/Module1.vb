@@ -202,8 +202,7 @@ Module Module1
 
     Public Function App_Path() As String
         ' DirectoryName has no trailing backslash, so callers must add one before a file name.
-        Dim path As String = (New System.IO.FileInfo(Application.ExecutablePath)).DirectoryName
-        Return path
+        Return (New System.IO.FileInfo(Application.ExecutablePath)).DirectoryName
     End Function
 
 
