@@ -89,21 +89,21 @@ Public Class FormSave
         ' Only the Y axis grid colour is kept. ChangeImageBack applies it to the grid and ticks of
         ' both axes.
         OriginalLayout_MajorDivisions = Full.ScatterGraph1.YAxes(0).MajorDivisions.GridColor
-        Full.ScatterGraph1.YAxes(0).MajorDivisions.GridColor = Color.FromArgb(-4144960)
-        Full.ScatterGraph1.XAxes(0).MajorDivisions.GridColor = Color.FromArgb(-4144960)
-        Full.ScatterGraph1.YAxes(0).MajorDivisions.TickColor = Color.FromArgb(-4144960)
-        Full.ScatterGraph1.XAxes(0).MajorDivisions.TickColor = Color.FromArgb(-4144960)
+        Full.ScatterGraph1.YAxes(0).MajorDivisions.GridColor = Color.Silver
+        Full.ScatterGraph1.XAxes(0).MajorDivisions.GridColor = Color.Silver
+        Full.ScatterGraph1.YAxes(0).MajorDivisions.TickColor = Color.Silver
+        Full.ScatterGraph1.XAxes(0).MajorDivisions.TickColor = Color.Silver
         OriginalLayout_MinorDivisions = Full.ScatterGraph1.YAxes(0).MinorDivisions.GridColor
-        Full.ScatterGraph1.YAxes(0).MinorDivisions.GridColor = Color.FromArgb(-4144960)
-        Full.ScatterGraph1.XAxes(0).MinorDivisions.GridColor = Color.FromArgb(-4144960)
-        Full.ScatterGraph1.YAxes(0).MinorDivisions.TickColor = Color.FromArgb(-4144960)
-        Full.ScatterGraph1.XAxes(0).MinorDivisions.TickColor = Color.FromArgb(-4144960)
+        Full.ScatterGraph1.YAxes(0).MinorDivisions.GridColor = Color.Silver
+        Full.ScatterGraph1.XAxes(0).MinorDivisions.GridColor = Color.Silver
+        Full.ScatterGraph1.YAxes(0).MinorDivisions.TickColor = Color.Silver
+        Full.ScatterGraph1.XAxes(0).MinorDivisions.TickColor = Color.Silver
         OriginalLayout_LabelForeColor = Full.ScatterGraph1.YAxes(0).MajorDivisions.LabelForeColor
-        Full.ScatterGraph1.YAxes(0).MajorDivisions.LabelForeColor = Color.FromArgb(-16777216)
-        Full.ScatterGraph1.XAxes(0).MajorDivisions.LabelForeColor = Color.FromArgb(-16777216)
+        Full.ScatterGraph1.YAxes(0).MajorDivisions.LabelForeColor = Color.Black
+        Full.ScatterGraph1.XAxes(0).MajorDivisions.LabelForeColor = Color.Black
         OriginalLayout_CaptionForeColor = Full.ScatterGraph1.XAxes(0).CaptionForeColor
-        Full.ScatterGraph1.XAxes(0).CaptionForeColor = Color.FromArgb(-16777216)
-        Full.ScatterGraph1.YAxes(0).CaptionForeColor = Color.FromArgb(-16777216)
+        Full.ScatterGraph1.XAxes(0).CaptionForeColor = Color.Black
+        Full.ScatterGraph1.YAxes(0).CaptionForeColor = Color.Black
 
         Full.ScatterGraph1.PlotAreaBorder = NationalInstruments.UI.Border.Solid
 
@@ -115,7 +115,7 @@ Public Class FormSave
 
         ' Plots.Item(3) needs at least four plots on the graph.
         OriginalLayoutPlot3LineColor = Full.ScatterGraph1.Plots.Item(3).LineColor
-        Full.ScatterGraph1.Plots.Item(3).LineColor = Color.FromArgb(-65536)
+        Full.ScatterGraph1.Plots.Item(3).LineColor = Color.Red
 
 
     End Sub

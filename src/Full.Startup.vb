@@ -42,7 +42,7 @@ Partial Public Class Full
         For I As Integer = 1 To 150
             ' Reading Me.Handle creates the window handle if needed. The same message is posted
             ' 150 times.
-            SendMessage(Me.Handle, WM_APPCOMMAND, New IntPtr(197266), New IntPtr(655360L))
+            SendMessage(Me.Handle, WM_APPCOMMAND, New IntPtr(197266), New IntPtr(APPCOMMAND_VOLUME_UP << 16))
         Next
 
         ' Without Settings.ini, all configuration below is skipped and the timer still starts with
