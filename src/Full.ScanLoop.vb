@@ -105,15 +105,15 @@ Partial Public Class Full
             MaxSignalAtWorkingRange = 0
             Dim IntegrationTimeString As String = "0"
 
-            Dim IntegrationTimeSec As Double
+            Dim IntegrationTimeMs As Double
 
-            IntegrationTimeSec = wrapper.getIntegrationTime(spectrometerIndex) / 1000
+            IntegrationTimeMs = wrapper.getIntegrationTime(spectrometerIndex) / 1000
 
             ' The reading is in microseconds, so dividing by 1000 gives milliseconds. Only the
             ' exact doubling steps from 1.25 to 1280 ms match a case. Any other time keeps the
             ' previous Dark contents, keeps the previous adjusted limit and leaves the string at
             ' "0".
-            Select Case IntegrationTimeSec
+            Select Case IntegrationTimeMs
                 Case 1.25
                     For i = 0 To UBound(Dark)
                         Dark(i) = Dark1(i)
@@ -355,7 +355,7 @@ Partial Public Class Full
                         ' This converts to counts per ms and divides by the light-source reference
                         ' per ms to get percent, clipped to 0..100. Index i assumes the reference
                         ' uses the same 1 nm grid.
-                        newYdata(i) = newYdata(i) / IntegrationTimeSec / ((Module1.YdataTransmissionModeLightSource(i)) / (TransmissionModeIntTime)) * 100
+                        newYdata(i) = newYdata(i) / IntegrationTimeMs / ((Module1.YdataTransmissionModeLightSource(i)) / (TransmissionModeIntTime)) * 100
                         If newYdata(i) > 100 Then
                             newYdata(i) = 100
                         End If
