@@ -13,7 +13,7 @@ Partial Public Class Full
         Dim StartPL As Integer
         Dim Slope1, Slope2 As Double
         Dim CrestAnalysisResult As String
-        Dim EqualityCheck As Boolean
+        Dim Matched As Boolean
         Dim NatDiamFound As Boolean
         Dim DiamondPattern1 As Boolean
         Dim DiamondPattern2 As Boolean
@@ -116,8 +116,8 @@ Partial Public Class Full
         derivativeAt2 = Wavelength2 - StartPL
         Slope2 = PLDerivatives(derivativeAt2)
         ' The expected signs alternate positive and negative across the pairs from 412 to 461.
-        EqualityCheck = (Kulmakerroin(derivativeAt, Slope1, derivativeAt2, Slope2) > 0)
-        If EqualityCheck = True Then
+        Matched = (Kulmakerroin(derivativeAt, Slope1, derivativeAt2, Slope2) > 0)
+        If Matched = True Then
             DiamondPattern1 = False
             CrestAnalysisResult = CrestAnalysisResult & "0"
         Else
@@ -130,8 +130,8 @@ Partial Public Class Full
         Wavelength2 = 422
         derivativeAt2 = Wavelength2 - StartPL
         Slope2 = PLDerivatives(derivativeAt2)
-        EqualityCheck = (Kulmakerroin(derivativeAt, Slope1, derivativeAt2, Slope2) < 0)
-        If EqualityCheck = True Then
+        Matched = (Kulmakerroin(derivativeAt, Slope1, derivativeAt2, Slope2) < 0)
+        If Matched = True Then
             DiamondPattern1 = False
             CrestAnalysisResult = CrestAnalysisResult & "0"
         Else
@@ -144,8 +144,8 @@ Partial Public Class Full
         Wavelength2 = 428
         derivativeAt2 = Wavelength2 - StartPL
         Slope2 = PLDerivatives(derivativeAt2)
-        EqualityCheck = (Kulmakerroin(derivativeAt, Slope1, derivativeAt2, Slope2) > 0)
-        If EqualityCheck = True Then
+        Matched = (Kulmakerroin(derivativeAt, Slope1, derivativeAt2, Slope2) > 0)
+        If Matched = True Then
             DiamondPattern1 = False
             CrestAnalysisResult = CrestAnalysisResult & "0"
         Else
@@ -158,8 +158,8 @@ Partial Public Class Full
         Wavelength2 = 434
         derivativeAt2 = Wavelength2 - StartPL
         Slope2 = PLDerivatives(derivativeAt2)
-        EqualityCheck = (Kulmakerroin(derivativeAt, Slope1, derivativeAt2, Slope2) < 0)
-        If EqualityCheck = True Then
+        Matched = (Kulmakerroin(derivativeAt, Slope1, derivativeAt2, Slope2) < 0)
+        If Matched = True Then
             DiamondPattern1 = False
             CrestAnalysisResult = CrestAnalysisResult & "0"
         Else
@@ -172,8 +172,8 @@ Partial Public Class Full
         Wavelength2 = 438
         derivativeAt2 = Wavelength2 - StartPL
         Slope2 = PLDerivatives(derivativeAt2)
-        EqualityCheck = (Kulmakerroin(derivativeAt, Slope1, derivativeAt2, Slope2) > 0)
-        If EqualityCheck = True Then
+        Matched = (Kulmakerroin(derivativeAt, Slope1, derivativeAt2, Slope2) > 0)
+        If Matched = True Then
             DiamondPattern1 = False
             CrestAnalysisResult = CrestAnalysisResult & "0"
         Else
@@ -186,8 +186,8 @@ Partial Public Class Full
         Wavelength2 = 447
         derivativeAt2 = Wavelength2 - StartPL
         Slope2 = PLDerivatives(derivativeAt2)
-        EqualityCheck = (Kulmakerroin(derivativeAt, Slope1, derivativeAt2, Slope2) < 0)
-        If EqualityCheck = True Then
+        Matched = (Kulmakerroin(derivativeAt, Slope1, derivativeAt2, Slope2) < 0)
+        If Matched = True Then
             DiamondPattern1 = False
             CrestAnalysisResult = CrestAnalysisResult & "0"
         Else
@@ -200,8 +200,8 @@ Partial Public Class Full
         Wavelength2 = 452
         derivativeAt2 = Wavelength2 - StartPL
         Slope2 = PLDerivatives(derivativeAt2)
-        EqualityCheck = (Kulmakerroin(derivativeAt, Slope1, derivativeAt2, Slope2) > 0)
-        If EqualityCheck = True Then
+        Matched = (Kulmakerroin(derivativeAt, Slope1, derivativeAt2, Slope2) > 0)
+        If Matched = True Then
             DiamondPattern1 = False
             CrestAnalysisResult = CrestAnalysisResult & "0"
         Else
@@ -214,8 +214,8 @@ Partial Public Class Full
         Wavelength2 = 461
         derivativeAt2 = Wavelength2 - StartPL
         Slope2 = PLDerivatives(derivativeAt2)
-        EqualityCheck = (Kulmakerroin(derivativeAt, Slope1, derivativeAt2, Slope2) < 0)
-        If EqualityCheck = True Then
+        Matched = (Kulmakerroin(derivativeAt, Slope1, derivativeAt2, Slope2) < 0)
+        If Matched = True Then
             DiamondPattern1 = False
             CrestAnalysisResult = CrestAnalysisResult & "0"
         Else
@@ -229,16 +229,16 @@ Partial Public Class Full
         Wavelength2 = 500
         derivativeAt2 = Wavelength2 - StartPL
         Slope2 = PLDerivatives(derivativeAt2)
-        EqualityCheck = (Kulmakerroin(derivativeAt, Slope1, derivativeAt2, Slope2) > 0)
-        If EqualityCheck = True Then
+        Matched = (Kulmakerroin(derivativeAt, Slope1, derivativeAt2, Slope2) > 0)
+        If Matched = True Then
             Wavelength1 = 500
             derivativeAt = Wavelength1 - StartPL
             Slope1 = PLDerivatives(derivativeAt)
             Wavelength2 = 520
             derivativeAt2 = Wavelength2 - StartPL
             Slope2 = PLDerivatives(derivativeAt2)
-            EqualityCheck = (Kulmakerroin(derivativeAt, Slope1, derivativeAt2, Slope2) < 0)
-            If EqualityCheck = True Then
+            Matched = (Kulmakerroin(derivativeAt, Slope1, derivativeAt2, Slope2) < 0)
+            If Matched = True Then
                 PeakA = True
             End If
         End If
@@ -250,8 +250,8 @@ Partial Public Class Full
         Wavelength2 = 459
         derivativeAt2 = Wavelength2 - StartPL
         Slope2 = PLDerivatives(derivativeAt2)
-        EqualityCheck = (Kulmakerroin(derivativeAt, Slope1, derivativeAt2, Slope2) < 0)
-        If EqualityCheck = True Then
+        Matched = (Kulmakerroin(derivativeAt, Slope1, derivativeAt2, Slope2) < 0)
+        If Matched = True Then
             DiamondPattern1 = False
             CrestAnalysisResult = CrestAnalysisResult & "0"
         Else
@@ -277,8 +277,8 @@ Partial Public Class Full
             derivativeAt2 = Wavelength2 - StartPL
             ' These compare raw intensities, not slopes: 470–520 must rise in 10 nm steps, and
             ' 550–660 must fall.
-            EqualityCheck = (PLY(derivativeAt) < PLY(derivativeAt2))
-            If EqualityCheck Then
+            Matched = (PLY(derivativeAt) < PLY(derivativeAt2))
+            If Matched Then
                 CrestAnalysisResult = CrestAnalysisResult & "1"
             Else
                 DiamondPattern2 = False
@@ -289,8 +289,8 @@ Partial Public Class Full
             derivativeAt = Wavelength1 - StartPL
             Wavelength2 = 490
             derivativeAt2 = Wavelength2 - StartPL
-            EqualityCheck = (PLY(derivativeAt) < PLY(derivativeAt2))
-            If EqualityCheck Then
+            Matched = (PLY(derivativeAt) < PLY(derivativeAt2))
+            If Matched Then
                 CrestAnalysisResult = CrestAnalysisResult & "1"
             Else
                 DiamondPattern2 = False
@@ -301,8 +301,8 @@ Partial Public Class Full
             derivativeAt = Wavelength1 - StartPL
             Wavelength2 = 500
             derivativeAt2 = Wavelength2 - StartPL
-            EqualityCheck = (PLY(derivativeAt) < PLY(derivativeAt2))
-            If EqualityCheck Then
+            Matched = (PLY(derivativeAt) < PLY(derivativeAt2))
+            If Matched Then
                 CrestAnalysisResult = CrestAnalysisResult & "1"
             Else
                 DiamondPattern2 = False
@@ -313,8 +313,8 @@ Partial Public Class Full
             derivativeAt = Wavelength1 - StartPL
             Wavelength2 = 510
             derivativeAt2 = Wavelength2 - StartPL
-            EqualityCheck = (PLY(derivativeAt) < PLY(derivativeAt2))
-            If EqualityCheck Then
+            Matched = (PLY(derivativeAt) < PLY(derivativeAt2))
+            If Matched Then
                 CrestAnalysisResult = CrestAnalysisResult & "1"
             Else
                 DiamondPattern2 = False
@@ -325,8 +325,8 @@ Partial Public Class Full
             derivativeAt = Wavelength1 - StartPL
             Wavelength2 = 520
             derivativeAt2 = Wavelength2 - StartPL
-            EqualityCheck = (PLY(derivativeAt) < PLY(derivativeAt2))
-            If EqualityCheck Then
+            Matched = (PLY(derivativeAt) < PLY(derivativeAt2))
+            If Matched Then
                 CrestAnalysisResult = CrestAnalysisResult & "1"
             Else
                 DiamondPattern2 = False
@@ -337,8 +337,8 @@ Partial Public Class Full
             derivativeAt = Wavelength1 - StartPL
             Wavelength2 = 560
             derivativeAt2 = Wavelength2 - StartPL
-            EqualityCheck = (PLY(derivativeAt) > PLY(derivativeAt2))
-            If EqualityCheck Then
+            Matched = (PLY(derivativeAt) > PLY(derivativeAt2))
+            If Matched Then
                 CrestAnalysisResult = CrestAnalysisResult & "1"
             Else
                 DiamondPattern2 = False
@@ -349,8 +349,8 @@ Partial Public Class Full
             derivativeAt = Wavelength1 - StartPL
             Wavelength2 = 570
             derivativeAt2 = Wavelength2 - StartPL
-            EqualityCheck = (PLY(derivativeAt) > PLY(derivativeAt2))
-            If EqualityCheck Then
+            Matched = (PLY(derivativeAt) > PLY(derivativeAt2))
+            If Matched Then
                 CrestAnalysisResult = CrestAnalysisResult & "1"
             Else
                 DiamondPattern2 = False
@@ -361,8 +361,8 @@ Partial Public Class Full
             derivativeAt = Wavelength1 - StartPL
             Wavelength2 = 580
             derivativeAt2 = Wavelength2 - StartPL
-            EqualityCheck = (PLY(derivativeAt) > PLY(derivativeAt2))
-            If EqualityCheck Then
+            Matched = (PLY(derivativeAt) > PLY(derivativeAt2))
+            If Matched Then
                 CrestAnalysisResult = CrestAnalysisResult & "1"
             Else
                 DiamondPattern2 = False
@@ -373,8 +373,8 @@ Partial Public Class Full
             derivativeAt = Wavelength1 - StartPL
             Wavelength2 = 590
             derivativeAt2 = Wavelength2 - StartPL
-            EqualityCheck = (PLY(derivativeAt) > PLY(derivativeAt2))
-            If EqualityCheck Then
+            Matched = (PLY(derivativeAt) > PLY(derivativeAt2))
+            If Matched Then
                 CrestAnalysisResult = CrestAnalysisResult & "1"
             Else
                 DiamondPattern2 = False
@@ -385,8 +385,8 @@ Partial Public Class Full
             derivativeAt = Wavelength1 - StartPL
             Wavelength2 = 600
             derivativeAt2 = Wavelength2 - StartPL
-            EqualityCheck = (PLY(derivativeAt) > PLY(derivativeAt2))
-            If EqualityCheck Then
+            Matched = (PLY(derivativeAt) > PLY(derivativeAt2))
+            If Matched Then
                 CrestAnalysisResult = CrestAnalysisResult & "1"
             Else
                 DiamondPattern2 = False
@@ -397,8 +397,8 @@ Partial Public Class Full
             derivativeAt = Wavelength1 - StartPL
             Wavelength2 = 620
             derivativeAt2 = Wavelength2 - StartPL
-            EqualityCheck = (PLY(derivativeAt) > PLY(derivativeAt2))
-            If EqualityCheck Then
+            Matched = (PLY(derivativeAt) > PLY(derivativeAt2))
+            If Matched Then
                 CrestAnalysisResult = CrestAnalysisResult & "1"
             Else
                 DiamondPattern2 = False
@@ -409,8 +409,8 @@ Partial Public Class Full
             derivativeAt = Wavelength1 - StartPL
             Wavelength2 = 640
             derivativeAt2 = Wavelength2 - StartPL
-            EqualityCheck = (PLY(derivativeAt) > PLY(derivativeAt2))
-            If EqualityCheck Then
+            Matched = (PLY(derivativeAt) > PLY(derivativeAt2))
+            If Matched Then
                 CrestAnalysisResult = CrestAnalysisResult & "1"
             Else
                 DiamondPattern2 = False
@@ -421,8 +421,8 @@ Partial Public Class Full
             derivativeAt = Wavelength1 - StartPL
             Wavelength2 = 660
             derivativeAt2 = Wavelength2 - StartPL
-            EqualityCheck = (PLY(derivativeAt) > PLY(derivativeAt2))
-            If EqualityCheck Then
+            Matched = (PLY(derivativeAt) > PLY(derivativeAt2))
+            If Matched Then
                 CrestAnalysisResult = CrestAnalysisResult & "1"
             Else
                 DiamondPattern2 = False
@@ -439,8 +439,8 @@ Partial Public Class Full
                 derivativeAt = Wavelength1 - StartPL
                 Wavelength2 = 435
                 derivativeAt2 = Wavelength2 - StartPL
-                EqualityCheck = PLY(derivativeAt) > PLY(derivativeAt2)
-                If EqualityCheck Then
+                Matched = PLY(derivativeAt) > PLY(derivativeAt2)
+                If Matched Then
                     DblResult = DblResult & "0"
                 Else
                     DblResult = DblResult & "1"
@@ -449,8 +449,8 @@ Partial Public Class Full
                 derivativeAt = Wavelength1 - StartPL
                 Wavelength2 = 440
                 derivativeAt2 = Wavelength2 - StartPL
-                EqualityCheck = PLY(derivativeAt) > PLY(derivativeAt2)
-                If EqualityCheck Then
+                Matched = PLY(derivativeAt) > PLY(derivativeAt2)
+                If Matched Then
                     DblResult = DblResult & "0"
                 Else
                     DblResult = DblResult & "1"
@@ -459,8 +459,8 @@ Partial Public Class Full
                 derivativeAt = Wavelength1 - StartPL
                 Wavelength2 = 460
                 derivativeAt2 = Wavelength2 - StartPL
-                EqualityCheck = PLY(derivativeAt) < PLY(derivativeAt2)
-                If EqualityCheck Then
+                Matched = PLY(derivativeAt) < PLY(derivativeAt2)
+                If Matched Then
                     DblResult = DblResult & "0"
                 Else
                     DblResult = DblResult & "1"
@@ -469,8 +469,8 @@ Partial Public Class Full
                 derivativeAt = Wavelength1 - StartPL
                 Wavelength2 = 491
                 derivativeAt2 = Wavelength2 - StartPL
-                EqualityCheck = PLY(derivativeAt) > PLY(derivativeAt2)
-                If EqualityCheck Then
+                Matched = PLY(derivativeAt) > PLY(derivativeAt2)
+                If Matched Then
                     DblResult = DblResult & "0"
                 Else
                     DblResult = DblResult & "1"
@@ -479,8 +479,8 @@ Partial Public Class Full
                 derivativeAt = Wavelength1 - StartPL
                 Wavelength2 = 635
                 derivativeAt2 = Wavelength2 - StartPL
-                EqualityCheck = PLY(derivativeAt) < PLY(derivativeAt2)
-                If EqualityCheck Then
+                Matched = PLY(derivativeAt) < PLY(derivativeAt2)
+                If Matched Then
                     DblResult = DblResult & "0"
                 Else
                     DblResult = DblResult & "1"
@@ -497,8 +497,8 @@ Partial Public Class Full
                 derivativeAt = Wavelength1 - StartPL
                 Wavelength2 = 734
                 derivativeAt2 = Wavelength2 - StartPL
-                EqualityCheck = PLY(derivativeAt) > PLY(derivativeAt2)
-                If EqualityCheck Then
+                Matched = PLY(derivativeAt) > PLY(derivativeAt2)
+                If Matched Then
                     CrestAnalysisResult = CrestAnalysisResult & "0"
                     SiVResult = SiVResult & "0"
                 Else
@@ -508,8 +508,8 @@ Partial Public Class Full
                 derivativeAt = Wavelength1 - StartPL
                 Wavelength2 = 737
                 derivativeAt2 = Wavelength2 - StartPL
-                EqualityCheck = PLY(derivativeAt) > PLY(derivativeAt2)
-                If EqualityCheck Then
+                Matched = PLY(derivativeAt) > PLY(derivativeAt2)
+                If Matched Then
                     SiVResult = SiVResult & "0"
                 Else
                     SiVResult = SiVResult & "1"
@@ -518,8 +518,8 @@ Partial Public Class Full
                 derivativeAt = Wavelength1 - StartPL
                 Wavelength2 = 740
                 derivativeAt2 = Wavelength2 - StartPL
-                EqualityCheck = PLY(derivativeAt) < PLY(derivativeAt2)
-                If EqualityCheck Then
+                Matched = PLY(derivativeAt) < PLY(derivativeAt2)
+                If Matched Then
                     SiVResult = SiVResult & "0"
                 Else
                     SiVResult = SiVResult & "1"
@@ -528,8 +528,8 @@ Partial Public Class Full
                 derivativeAt = Wavelength1 - StartPL
                 Wavelength2 = 743
                 derivativeAt2 = Wavelength2 - StartPL
-                EqualityCheck = PLY(derivativeAt) < PLY(derivativeAt2)
-                If EqualityCheck Then
+                Matched = PLY(derivativeAt) < PLY(derivativeAt2)
+                If Matched Then
                     SiVResult = SiVResult & "0"
                 Else
                     SiVResult = SiVResult & "1"
